@@ -42,7 +42,7 @@ Public Class CTRL_ImportTXT
                         Dim Cls As New CLS_InterfaceTxt
                         Cls.ImportDocument(FilePath, BookDataSet)
                         ErroMessage = Cls.ErroMessage
-                    Case "Texto_1_0_1"
+                    Case "Texto_1_1"
                         Dim Cls As New CLS_InterfaceTxt_1
                         Cls.ImportDocument(FilePath, BookDataSet)
                         ErroMessage = Cls.ErroMessage
@@ -78,7 +78,7 @@ Public Class CTRL_ImportTXT
 
     Private Function GetDefaultStructure(ByVal Version As String) As String
         Dim [Structure] As New Text.StringBuilder
-        ' Only Texto_1_2 has its own layout. Texto_1_0, Texto_1_0_1 and any other value all show
+        ' Only Texto_1_2 has its own layout. Texto_1_0, Texto_1_1 and any other value all show
         ' the older layout built around the GT record.
         Select Case Version
             Case "Texto_1_2"

@@ -116,7 +116,7 @@ Public Class CLS_Invoices
                 If Proyecto Is Nothing Then Proyecto = CHK_NET_Serv.GetProject(ProjectId)
                 Dim serial As String = String.Empty
                 If Proyecto IsNot Nothing AndAlso Proyecto.Id > 0 Then
-                    With LORVAVEX.EVRERA.GLOBAL.CONFIG
+                    With New LORVAVEX.EVRERA.GLOBAL.CONFIG
                         .ProjectName = Proyecto.ConfigurationName
                         .LicenseSerial = Proyecto.LicenseSerial
                         .LicenseObjectId = Proyecto.LicenseObjectId

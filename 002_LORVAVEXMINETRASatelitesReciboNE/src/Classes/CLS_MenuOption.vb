@@ -283,7 +283,7 @@ Namespace Classes
         Public Sub PerformMenuFoliosClick(ByVal Parent As System.Windows.Forms.Form, ByVal e As Microsoft.VisualBasic.ApplicationServices.StartupEventArgs)
             ' The configuration is reloaded on each call, so a change of CFD version applies the
             ' next time the menu is used. Versions 4.0 and 4.0.1 get the newer folio screen.
-            gGeneralConfig = New CLS_GeneralConfigBAL().LoadGeneralConfiguracion()
+            gGeneralConfig = New Facturak.BusinessLayer.CLS_GeneralConfigBAL().LoadGeneralConfiguracion()
             ' Declared without a type, so the UrlDocumentation, MdiParent and Show calls are bound
             ' at run time and work for either form class.
             Dim oxFEC240012
@@ -325,7 +325,7 @@ Namespace Classes
 
             ' Same rule as folios: CFD 4.0 and 4.0.1 use xFEC240012, any other version uses
             ' xFEC240011.
-            gGeneralConfig = New CLS_GeneralConfigBAL().LoadGeneralConfiguracion()
+            gGeneralConfig = New Facturak.BusinessLayer.CLS_GeneralConfigBAL().LoadGeneralConfiguracion()
             Dim oxFEC240011
             If gGeneralConfig.CFDVersion = CLS_GeneralConfigInfo.eCFDVersion.v4_0 Or gGeneralConfig.CFDVersion = CLS_GeneralConfigInfo.eCFDVersion.v4_0_1 Then
                 oxFEC240011 = New xFEC240012
