@@ -57,10 +57,10 @@ Public Class xRNC100010
                 Throw New Exception("Seleccione de la bitacora un registro con recibos por generar.")
             End If
             GenerateRecibos()
-            ShowInformation()
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Informacion", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
+        ShowInformation()
     End Sub
 
     Protected Overridable Function GetImportForm() As Form
@@ -80,7 +80,8 @@ Public Class xRNC100010
 
     ''' <summary>
     ''' Generates every unprocessed receipt of the batch (its rows of one NumEmpleado). A batch whose
-    ''' payroll key is already on file is refused; a receipt that fails is counted and the run goes on.
+    ''' payroll key is already on file is refused; a receipt that fails is counted and the run goes on,
+    ''' and the failures are reported once the log is updated.
     ''' </summary>
     Public Sub GenerateRecibos()
         Dim ReciboBAL As New ReciboNETCore.BusinessLayer.CLS_ReciboBAL
@@ -93,10 +94,10 @@ Public Class xRNC100010
         Dim Emisor = New CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_CompaniaBAL().GetCompaniaInfo()
         ' Loads MOD_General.gGeneralConfig, whose RegimenFiscal the CFDI's Emisor takes.
         Call New Facturak.BusinessLayer.CLS_GeneralConfigBAL().LoadGeneralConfiguracion()
-        Dim Generados As Integer = 0, Errores As Integer = 0
+        Dim Generados As Integer = 0, Errores As New List(Of String)
         SplashScreenManager1.ShowWaitForm()
         For Each Recibo In Recibos
-            ReciboBAL.SetTiempoRestante(SplashScreenManager1, RFCs, (Generados + Errores).ToString(), Errores)
+            ReciboBAL.SetTiempoRestante(SplashScreenManager1, RFCs, (Generados + Errores.Count).ToString(), Errores.Count)
             Try
                 Dim Comprobante = Stamp(ReciboBAL, Emisor, Recibo.ToArray())
                 For Each Row In Recibo
@@ -111,7 +112,7 @@ Public Class xRNC100010
                 Generados += 1
                 ReciboBAL.SendRecibo2Guardata(Comprobante.UUID)
             Catch ex As Exception
-                Errores += 1
+                Errores.Add(String.Format("{0}: {1}", Recibo.First()("RFC"), ex.Message))
             End Try
         Next
         SplashScreenManager1.CloseWaitForm()
@@ -119,9 +120,10 @@ Public Class xRNC100010
         Dim Bitacora = BitacoraBAL.GetentityObject(CInt(m_Bookdataset.HeaderTable.Rows(0)("IdBitacora")))
         Bitacora.NumRecinosGenerados += Generados
         Bitacora.FechaGeneracion = Now
-        Bitacora.Completo = (Errores = 0)
+        Bitacora.Completo = (Errores.Count = 0)
         BitacoraBAL.Save(Bitacora)
         m_IsGenerated = Bitacora.Completo
+        If Errores.Count > 0 Then Throw New Exception(String.Format("Recibos sin generar: {0}{1}{2}", Errores.Count, vbCrLf, String.Join(vbCrLf, Errores)))
     End Sub
 
     ''' <summary>

@@ -24,8 +24,6 @@ namespace CrystalDecisions.CrystalReports.Engine
 
         public ExportOptions ExportOptions { get; } = new ExportOptions();
         public PrintOptions PrintOptions { get; } = new PrintOptions();
-        public string FileName { get { return m_FileName; } }
-        public bool IsLoaded { get { return m_FileName != null; } }
 
         public virtual void Load(string filename)
         {
@@ -39,16 +37,7 @@ namespace CrystalDecisions.CrystalReports.Engine
             m_Parameters.Add(new KeyValuePair<string, object>(name, val));
         }
 
-        public void SetParameterValue(int index, object val)
-        {
-            SetParameterValue(index.ToString(), val);
-        }
-
         public void SetDatabaseLogon(string user, string password, string server, string database)
-        {
-        }
-
-        public void SetDatabaseLogon(string user, string password)
         {
         }
 

@@ -2,17 +2,14 @@
 // formats, destinations, request context). Plain stand-in: see ReportDocument.
 namespace CrystalDecisions.Shared
 {
-    public enum ExportFormatType { NoFormat, CrystalReport, RichText, WordForWindows, Excel, PortableDocFormat }
+    public enum ExportFormatType { NoFormat, WordForWindows, PortableDocFormat }
 
-    public enum ExportDestinationType { NoDestination, DiskFile, ExchangeFolder, MicrosoftMail }
+    public enum ExportDestinationType { NoDestination, DiskFile }
 
     public interface IExportFormatOptions { }
 
     public class PdfRtfWordFormatOptions : IExportFormatOptions
     {
-        public int FirstPageNumber { get; set; }
-        public int LastPageNumber { get; set; }
-        public bool UsePageRange { get; set; }
     }
 
     public class DiskFileDestinationOptions

@@ -123,7 +123,7 @@ namespace DevExpress.XtraBars
         internal LinksInfo(BarItemLinkCollection links) { this.links = links; }
         public new void AddRange(IEnumerable<LinkPersistInfo> infos)
         {
-            foreach (var i in infos) { base.Add(i); links.Add(i.Item).Caption = i.UserCaption; }
+            foreach (var i in infos) { base.Add(i); links.Add(i.Item).Caption = i.UserDefine.HasFlag(BarLinkUserDefines.Caption) ? i.UserCaption : null; }
         }
     }
 

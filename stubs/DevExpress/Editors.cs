@@ -146,6 +146,7 @@ namespace DevExpress.XtraEditors.Repository
 
         public override string GetDisplayText(object value)
         {
+            if (value == null || value is DBNull) return NullText;
             foreach (var item in GetItems()) if (Equals(item.Key, value) || Convert.ToString(item.Key) == Convert.ToString(value)) return item.Value;
             return base.GetDisplayText(value);
         }

@@ -299,6 +299,10 @@ namespace DevExpress.XtraGrid.Views.Base
     {
         List<object> source = new List<object>();
         List<int> rows = new List<int>();
+        // The grid's lines: a row handle, or -n for the n-th group header (text in groupTexts).
+        List<int> display = new List<int>();
+        List<string> groupTexts = new List<string>();
+        List<GridColumn> grouped = new List<GridColumn>();
         PropertyDescriptorCollection properties = new PropertyDescriptorCollection(null);
         readonly HashSet<object> selected = new HashSet<object>();
         int focused = GridControl.InvalidRowHandle;
@@ -317,6 +321,8 @@ namespace DevExpress.XtraGrid.Views.Base
         public object DataSource => GridControl?.DataSource;
         public int RowCount => rows.Count;
         protected virtual bool CheckBoxSelector => false;
+        protected virtual int GroupLevels => 0;
+        protected virtual string GroupSummaryText(List<int> rowHandles) => "";
         protected virtual bool MultiSelect => false;
 
         internal override void Attach(GridControl grid)
@@ -332,6 +338,7 @@ namespace DevExpress.XtraGrid.Views.Base
             g.SelectionChanged -= GridSelectionChanged; g.SelectionChanged += GridSelectionChanged;
             g.ColumnWidthChanged -= WidthChanged; g.ColumnWidthChanged += WidthChanged;
             g.ColumnDisplayIndexChanged -= DisplayIndexChanged; g.ColumnDisplayIndexChanged += DisplayIndexChanged;
+            g.RowPostPaint -= RowPostPaint; g.RowPostPaint += RowPostPaint;
             OnDataSourceChanged();
         }
 
@@ -342,7 +349,7 @@ namespace DevExpress.XtraGrid.Views.Base
             g.CellValueNeeded -= CellValueNeeded; g.CellValuePushed -= CellValuePushed; g.CellFormatting -= CellFormatting;
             g.CurrentCellChanged -= CurrentCellChanged; g.ColumnHeaderMouseClick -= HeaderClick;
             g.CurrentCellDirtyStateChanged -= DirtyStateChanged; g.SelectionChanged -= GridSelectionChanged;
-            g.ColumnWidthChanged -= WidthChanged; g.ColumnDisplayIndexChanged -= DisplayIndexChanged;
+            g.ColumnWidthChanged -= WidthChanged; g.ColumnDisplayIndexChanged -= DisplayIndexChanged; g.RowPostPaint -= RowPostPaint;
         }
 
         bool Active => GridControl != null && GridControl.MainView == this;
@@ -393,11 +400,38 @@ namespace DevExpress.XtraGrid.Views.Base
                 list = ordered.ToList();
             }
             rows = list;
+            BuildGroups(sorted.Take(GroupLevels).ToList());
             int old = focused;
             focused = rows.Count == 0 ? GridControl.InvalidRowHandle : (focused < 0 || focused >= rows.Count ? 0 : focused);
             ShowRows();
             if (old != focused) FocusedRowChanged?.Invoke(this, new FocusedRowChangedEventArgs(old, focused));
         }
+
+        // Adds a header line before each run of rows with the same values in the grouped columns.
+        void BuildGroups(List<GridColumn> columns)
+        {
+            grouped = columns;
+            display = new List<int>();
+            groupTexts = new List<string>();
+            string[] last = null;
+            for (int h = 0; h < rows.Count; h++)
+            {
+                var keys = columns.Select(c => GetRowCellDisplayText(h, c)).ToArray();
+                for (int level = 0; level < keys.Length; level++)
+                {
+                    if (last != null && Enumerable.Range(0, level + 1).All(i => keys[i] == last[i])) continue;
+                    var members = Enumerable.Range(h, rows.Count - h)
+                        .TakeWhile(x => Enumerable.Range(0, level + 1).All(i => GetRowCellDisplayText(x, columns[i]) == keys[i])).ToList();
+                    groupTexts.Add(new string(' ', level * 6) + columns[level].Caption + ": " + keys[level] + "    " + GroupSummaryText(members));
+                    display.Add(-groupTexts.Count);
+                }
+                last = keys;
+                display.Add(h);
+            }
+        }
+
+        int Handle(int gridRow) => gridRow >= 0 && gridRow < display.Count ? display[gridRow] : GridControl.InvalidRowHandle;
+        int GridRow(int rowHandle) => display.IndexOf(rowHandle);
 
         static object SortKey(object value) => value is DBNull ? null : value;
 
@@ -423,7 +457,7 @@ namespace DevExpress.XtraGrid.Views.Base
             building = true;
             try
             {
-                var visible = VisibleColumns.ToList();
+                var visible = VisibleColumns.Except(grouped).ToList();
                 bool same = g.Columns.Count == visible.Count + (CheckBoxSelector ? 1 : 0) &&
                             visible.Select((c, i) => g.Columns[i + (CheckBoxSelector ? 1 : 0)].Tag == c).All(x => x);
                 if (!same || rebuildColumns)
@@ -454,11 +488,12 @@ namespace DevExpress.XtraGrid.Views.Base
                     if (col.Tag is GridColumn c)
                         col.HeaderCell.SortGlyphDirection = c.SortOrder == ColumnSortOrder.Ascending ? SortOrder.Ascending : c.SortOrder == ColumnSortOrder.Descending ? SortOrder.Descending : SortOrder.None;
                 g.MultiSelect = MultiSelect && !CheckBoxSelector;
-                g.RowCount = g.Columns.Count > 0 ? rows.Count : 0;
-                if (focused >= 0 && focused < g.RowCount && g.Columns.Count > 0)
+                g.RowCount = g.Columns.Count > 0 ? display.Count : 0;
+                int line = GridRow(focused);
+                if (line >= 0 && line < g.RowCount && g.Columns.Count > 0)
                 {
                     var cell = g.CurrentCell;
-                    if (cell == null || cell.RowIndex != focused) g.CurrentCell = g.Rows[focused].Cells[g.Columns.Cast<DataGridViewColumn>().First(x => x.Visible).Index];
+                    if (cell == null || cell.RowIndex != line) g.CurrentCell = g.Rows[line].Cells[g.Columns.Cast<DataGridViewColumn>().First(x => x.Visible).Index];
                 }
                 g.Invalidate();
             }
@@ -525,8 +560,10 @@ namespace DevExpress.XtraGrid.Views.Base
                     (row as DataRowView)?.EndEdit();
                 }
             }
-            GridControl?.Grid.InvalidateRow(rowHandle);
+            InvalidateRow(rowHandle);
         }
+
+        void InvalidateRow(int rowHandle) { int line = GridRow(rowHandle); if (line >= 0) GridControl?.Grid.InvalidateRow(line); }
 
         public int FocusedRowHandle
         {
@@ -535,10 +572,11 @@ namespace DevExpress.XtraGrid.Views.Base
             {
                 int old = focused;
                 focused = value;
-                if (Active && Valid(value) && GridControl.Grid.RowCount > value && GridControl.Grid.Columns.Count > 0)
+                int line = GridRow(value);
+                if (Active && Valid(value) && line >= 0 && GridControl.Grid.RowCount > line && GridControl.Grid.Columns.Count > 0)
                 {
                     building = true;
-                    try { GridControl.Grid.CurrentCell = GridControl.Grid.Rows[value].Cells[GridControl.Grid.CurrentCell?.ColumnIndex ?? 0]; }
+                    try { GridControl.Grid.CurrentCell = GridControl.Grid.Rows[line].Cells[GridControl.Grid.CurrentCell?.ColumnIndex ?? 0]; }
                     finally { building = false; }
                 }
                 if (old != value) FocusedRowChanged?.Invoke(this, new FocusedRowChangedEventArgs(old, value));
@@ -546,15 +584,16 @@ namespace DevExpress.XtraGrid.Views.Base
         }
 
         // Selection: kept by data row, so it survives a sort or a filter.
+        object Key(int rowHandle) { var row = source[rows[rowHandle]]; return (row as DataRowView)?.Row ?? row; }
         public int[] GetSelectedRows() => Enumerable.Range(0, rows.Count).Where(IsRowSelected).ToArray();
         public int SelectedRowsCount => GetSelectedRows().Length;
-        public bool IsRowSelected(int rowHandle) => Valid(rowHandle) && selected.Contains(source[rows[rowHandle]]);
-        public void SelectRow(int rowHandle) { if (Valid(rowHandle) && selected.Add(source[rows[rowHandle]])) OnSelectionChanged(rowHandle); }
-        public void UnselectRow(int rowHandle) { if (Valid(rowHandle) && selected.Remove(source[rows[rowHandle]])) OnSelectionChanged(rowHandle); }
+        public bool IsRowSelected(int rowHandle) => Valid(rowHandle) && selected.Contains(Key(rowHandle));
+        public void SelectRow(int rowHandle) { if (Valid(rowHandle) && selected.Add(Key(rowHandle))) OnSelectionChanged(rowHandle); }
+        public void UnselectRow(int rowHandle) { if (Valid(rowHandle) && selected.Remove(Key(rowHandle))) OnSelectionChanged(rowHandle); }
         public void ClearSelection() { selected.Clear(); OnSelectionChanged(-1); }
         void OnSelectionChanged(int rowHandle)
         {
-            if (rowHandle >= 0) GridControl?.Grid.InvalidateRow(rowHandle); else GridControl?.Grid.Invalidate();
+            if (rowHandle >= 0) InvalidateRow(rowHandle); else GridControl?.Grid.Invalidate();
             SelectionChanged?.Invoke(this, EventArgs.Empty);
         }
 
@@ -583,16 +622,19 @@ namespace DevExpress.XtraGrid.Views.Base
         void CellValueNeeded(object sender, DataGridViewCellValueEventArgs e)
         {
             var col = GridControl.Grid.Columns[e.ColumnIndex];
-            if (col == selectorColumn) e.Value = IsRowSelected(e.RowIndex);
-            else if (col.Tag is GridColumn c) e.Value = GetRowCellValue(e.RowIndex, c);
-            else e.Value = ExtraColumnValue(e.RowIndex, col);
+            int h = Handle(e.RowIndex);
+            if (h < 0) e.Value = null;
+            else if (col == selectorColumn) e.Value = IsRowSelected(h);
+            else if (col.Tag is GridColumn c) e.Value = GetRowCellValue(h, c);
+            else e.Value = ExtraColumnValue(h, col);
         }
 
         void CellValuePushed(object sender, DataGridViewCellValueEventArgs e)
         {
             var col = GridControl.Grid.Columns[e.ColumnIndex];
-            if (col == selectorColumn) { if (e.Value is bool b && b) SelectRow(e.RowIndex); else UnselectRow(e.RowIndex); }
-            else if (col.Tag is GridColumn c) SetRowCellValue(e.RowIndex, c, e.Value);
+            int h = Handle(e.RowIndex);
+            if (col == selectorColumn) { if (e.Value is bool b && b) SelectRow(h); else UnselectRow(h); }
+            else if (col.Tag is GridColumn c) SetRowCellValue(h, c, e.Value);
         }
 
         void DirtyStateChanged(object sender, EventArgs e)
@@ -605,31 +647,52 @@ namespace DevExpress.XtraGrid.Views.Base
         {
             if (e.RowIndex < 0) return;
             var col = GridControl.Grid.Columns[e.ColumnIndex];
+            int h = Handle(e.RowIndex);
+            if (h < 0)
+            {
+                e.CellStyle.BackColor = e.CellStyle.SelectionBackColor = SystemColors.ControlLight;
+                e.Value = col is DataGridViewCheckBoxColumn ? (object)false : "";
+                e.FormattingApplied = true;
+                return;
+            }
             if (col.Tag is GridColumn c)
             {
                 if (c.AppearanceCell.Options.UseBackColor) e.CellStyle.BackColor = c.AppearanceCell.BackColor;
                 if (!(col is DataGridViewCheckBoxColumn))
                 {
-                    e.Value = GetRowCellDisplayText(e.RowIndex, c);
+                    e.Value = GetRowCellDisplayText(h, c);
                     e.FormattingApplied = true;
                 }
                 else if (e.Value == null || e.Value is DBNull) { e.Value = false; e.FormattingApplied = true; }
             }
-            StyleRow(e.RowIndex, e.CellStyle);
+            StyleRow(h, e.CellStyle);
+        }
+
+        // A group header's text is drawn across its whole line.
+        void RowPostPaint(object sender, DataGridViewRowPostPaintEventArgs e)
+        {
+            int h = Handle(e.RowIndex);
+            if (h >= 0 || h == GridControl.InvalidRowHandle) return;
+            var g = GridControl.Grid;
+            var bounds = new Rectangle(e.RowBounds.Left + g.RowHeadersWidth, e.RowBounds.Top, e.RowBounds.Width - g.RowHeadersWidth, e.RowBounds.Height);
+            using (var back = new SolidBrush(SystemColors.ControlLight)) e.Graphics.FillRectangle(back, bounds);
+            using (var bold = new Font(g.Font, FontStyle.Bold))
+                TextRenderer.DrawText(e.Graphics, groupTexts[-h - 1], bold, bounds, SystemColors.ControlText, TextFormatFlags.Left | TextFormatFlags.VerticalCenter);
         }
 
         void CurrentCellChanged(object sender, EventArgs e)
         {
             if (building) return;
             var cell = GridControl.Grid.CurrentCell;
-            if (cell != null && cell.RowIndex != focused) FocusedRowHandle = cell.RowIndex;
+            int h = cell == null ? -1 : Handle(cell.RowIndex);
+            if (h >= 0 && h != focused) FocusedRowHandle = h;
         }
 
         void GridSelectionChanged(object sender, EventArgs e)
         {
             if (building || CheckBoxSelector || !MultiSelect) return;
             selected.Clear();
-            foreach (DataGridViewRow r in GridControl.Grid.SelectedRows) if (Valid(r.Index)) selected.Add(source[rows[r.Index]]);
+            foreach (DataGridViewRow r in GridControl.Grid.SelectedRows) if (Valid(Handle(r.Index))) selected.Add(Key(Handle(r.Index)));
             SelectionChanged?.Invoke(this, EventArgs.Empty);
         }
 
@@ -798,11 +861,17 @@ namespace DevExpress.XtraGrid.Views.Grid
         public GridGroupSummaryItemCollection GroupSummary { get; } = new GridGroupSummaryItemCollection();
         public string GroupPanelText { get; set; } = "";
         public string PreviewFieldName { get; set; } = "";
-        public int GroupCount { get; set; }
+        int groupCount;
+        public int GroupCount { get => groupCount; set { groupCount = value; RefreshData(); } }
         public event RowStyleEventHandler RowStyle;
 
         protected override bool CheckBoxSelector => OptionsSelection.MultiSelect && OptionsSelection.MultiSelectMode == GridMultiSelectMode.CheckBoxRowSelect;
         protected override bool MultiSelect => OptionsSelection.MultiSelect;
+        // The first GroupCount sorted columns group the rows.
+        protected override int GroupLevels => GroupCount;
+
+        protected override string GroupSummaryText(List<int> rowHandles) =>
+            string.Join("  ", GroupSummary.Select(s => s.Compute(rowHandles.Select(r => GetRowCellValue(r, s.FieldName)))));
 
         // The preview text (PreviewFieldName) is shown in a last, wide column.
         protected override void AddExtraColumns(DataGridView grid)

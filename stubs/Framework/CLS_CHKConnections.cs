@@ -24,7 +24,7 @@ namespace LORVAVEX.EVRERA.Clases
         private void Close(bool commit)
         {
             if (DataAccess.SqlHelper.CHKConnections == this) DataAccess.SqlHelper.CHKConnections = null;
-            if (commit) Transaction.Commit(); else Transaction.Rollback();
+            if (commit) Transaction.Commit(); else if (!Transaction.IsCompleted) Transaction.Rollback();
             Connection.Dispose();
         }
     }

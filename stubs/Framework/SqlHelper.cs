@@ -1,7 +1,7 @@
 // Stand-in for the LORVAVEX framework's data layer (LORVAVEX.EVRERA.DataAccess / LORVAVEX.PROCNASA.DataAccess):
 // SqlHelper runs the given statements on the local PostgreSQL (the stand-in for SQL Server) through Npgsql.
 // It drops T-SQL [ ] identifier quotes and rewrites nothing else. While CHKConnections is set, every call
-// runs on its connection and transaction. The PROCNASA class derives from the EVRERA one: one body, one shared state.
+// of that flow runs on its connection and transaction. The PROCNASA class derives from the EVRERA one: one body, one shared state.
 //
 // New SQL passes its values as parameters: @name placeholders in the statement and a dictionary of values,
 //   SqlHelper.ExecuteDatatable("select * from erecibos where num_doc = @p1", cs, New Dictionary(Of String, Object) From {{"@p1", 5}})
@@ -19,7 +19,9 @@ namespace LORVAVEX.EVRERA.DataAccess
     {
         protected SqlHelper() { }
 
-        public static Clases.CLS_CHKConnections CHKConnections { get; set; }
+        // Set by the flow that opens the transaction (and seen by threads it starts), not by others running meanwhile.
+        private static readonly System.Threading.AsyncLocal<Clases.CLS_CHKConnections> m_CHKConnections = new System.Threading.AsyncLocal<Clases.CLS_CHKConnections>();
+        public static Clases.CLS_CHKConnections CHKConnections { get => m_CHKConnections.Value; set => m_CHKConnections.Value = value; }
 
         public static int ExecuteNonQuery(string sql, string connectionString) => ExecuteNonQuery(sql, connectionString, 30);
         public static int ExecuteNonQuery(string sql, string connectionString, int timeout) => Run(sql, connectionString, timeout, null, c => c.ExecuteNonQuery());

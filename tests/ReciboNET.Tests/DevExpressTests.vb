@@ -50,8 +50,9 @@ Public Class DevExpressTests
     <Fact>
     Public Sub PreviewButtonOpensThePrintPreview()
         Using Screen As New xRNC110010()
+            Dim Before = Application.OpenForms.OfType(Of PrintPreviewDialog)().ToList()
             Click(Screen, "PreviewBarButtonItem")
-            Dim Preview = Application.OpenForms.OfType(Of PrintPreviewDialog)().Single()
+            Dim Preview = Application.OpenForms.OfType(Of PrintPreviewDialog)().Except(Before).Single()
             Preview.Close()
         End Using
     End Sub
@@ -63,14 +64,13 @@ Public Class DevExpressTests
     Public Sub WaitFormShowsItsCaptionAndCloses()
         Using Screen As New xRNC110010(), Splash As New DevExpress.XtraSplashScreen.SplashScreenManager(Screen, GetType(WaitForm1), True, True)
             Splash.ShowWaitForm()
-            Splash.SetWaitFormCaption("Exportando XML")
+            Splash.SetWaitFormCaption("Exportando XML 5")
             Assert.True(Splash.IsSplashFormVisible)
-            Dim Wait = Application.OpenForms.OfType(Of WaitForm1)().Single()
-            Assert.Equal("Exportando XML", Find(Of DevExpress.XtraWaitForm.ProgressPanel)(Wait).Single().Caption)
+            Dim Wait = Application.OpenForms.OfType(Of WaitForm1)().Single(Function(Form) Find(Of DevExpress.XtraWaitForm.ProgressPanel)(Form).Single().Caption = "Exportando XML 5")
 
             Splash.CloseWaitForm()
             Assert.False(Splash.IsSplashFormVisible)
-            Assert.Empty(Application.OpenForms.OfType(Of WaitForm1)())
+            Assert.DoesNotContain(Wait, Application.OpenForms.OfType(Of WaitForm1)())
         End Using
     End Sub
 End Class

@@ -10,8 +10,9 @@ Public Class InstallCollection
 End Class
 
 ''' <summary>
-''' Issue 6: the module's install (menu option RECIBONET_CHK) on a database of its own, and the
-''' licence check. They change the program's connection string and Projects.sys, so they run alone.
+''' Issue 6: the module's install (menu options RECIBONET_CHK, on a database of its own, and CHKAUTO),
+''' the receipt's amount in words and the licence check. They change the program's connection string
+''' and Projects.sys, so they run alone.
 ''' </summary>
 <Collection("Install")>
 Public Class InstallTests
@@ -55,14 +56,15 @@ Public Class InstallTests
     <Fact>
     Public Sub RecibonetCHK_OnAnEmptyDatabase_CreatesTheTablesAndMenus_AndASecondRunChangesNothing()
         Dim Main As String = CONFIG.SystemConnectionString
-        Dim Fresh As New Npgsql.NpgsqlConnectionStringBuilder(Main) With {.Database = "recibonet_install"}
+        ' One database per test run: runs at the same time on this server don't meet.
+        Dim Fresh As New Npgsql.NpgsqlConnectionStringBuilder(Main) With {.Database = "recibonet_install" & Process.GetCurrentProcess().Id}
         ' The stand-in schema files, as stubs/db/setup.sh loads them into a new database.
         Dim Folder As New DirectoryInfo(AppDomain.CurrentDomain.BaseDirectory)
         Do Until Directory.Exists(Path.Combine(Folder.FullName, "stubs", "db"))
             Folder = Folder.Parent
         Loop
-        SqlHelper.ExecuteNonQuery("drop database if exists recibonet_install with (force)", Main)
-        SqlHelper.ExecuteNonQuery("create database recibonet_install", Main)
+        SqlHelper.ExecuteNonQuery("drop database if exists " & Fresh.Database & " with (force)", Main)
+        SqlHelper.ExecuteNonQuery("create database " & Fresh.Database, Main)
         Using Connection As New Npgsql.NpgsqlConnection(Fresh.ConnectionString)
             Connection.Open()
             For Each Script In Directory.GetFiles(Path.Combine(Folder.FullName, "stubs", "db"), "*.sql").OrderBy(Function(f) f, StringComparer.Ordinal)
@@ -71,7 +73,7 @@ Public Class InstallTests
         End Using
         CONFIG.SystemConnectionString = Fresh.ConnectionString
         Try
-            Dim Messages = String.Join(vbLf, RunCHK())
+            Dim Messages As String = String.Join(vbLf, RunCHK())
             Assert.True(Messages = "Proceso terminado.", Messages)
             For Each Book In {"eRecibos", "eBitacora", "eTipoNominas"}
                 Assert.NotNull(New CLS_BookDataset(Book).HeaderTable)
@@ -82,10 +84,12 @@ Public Class InstallTests
             Assert.NotNull(New CLS_ReportBAL().GetReport("ReciboNomina"))
             Dim First As String = Snapshot()
 
-            Assert.Equal("Proceso terminado.", String.Join(vbLf, RunCHK()))
+            Messages = String.Join(vbLf, RunCHK())
+            Assert.True(Messages = "Proceso terminado.", Messages)
             Assert.Equal(First, Snapshot())
         Finally
             CONFIG.SystemConnectionString = Main
+            SqlHelper.ExecuteNonQuery("drop database " & Fresh.Database & " with (force)", Main)
         End Try
     End Sub
 

@@ -26,11 +26,11 @@ Public Class ScreensTests
     ''' Imports a TXT (layout 1.2) batch of two employees under this payroll key, as AAA's import
     ''' screen does, and returns its log entry.
     ''' </summary>
-    Private Shared Function ImportBatch(ByVal Key As String) As Integer
+    Private Shared Function ImportBatch(ByVal Key As String, Optional ByVal SecondTotal As String = "900") As Integer
         Dim FilePath = IO.Path.Combine(IO.Path.GetTempPath(), Key & ".txt")
         Dim Text As New System.Text.StringBuilder
         For Each Employee In {"1", "2"}
-            Text.AppendLine(String.Format("FE|N||MXN|1|{0}||||PEPJ80010{1}AB1|Empleado {1}||||||||||44100||1000|0|900", Key, Employee))
+            Text.AppendLine(String.Format("FE|N||MXN|1|{0}||||PEPJ80010{1}AB1|Empleado {1}||||||||||44100||1000|0|{2}", Key, Employee, If(Employee = "1", "900", SecondTotal)))
             Text.AppendLine("FD|Nomina")
             Text.AppendLine("GR|O|2016-07-15|2016-07-01|2016-07-15|15")
             Text.AppendLine(String.Format("RE|PEPJ800101HJCRRN01|||||||02|{0}||||04", Employee))
@@ -73,6 +73,20 @@ Public Class ScreensTests
         Dim Bitacora = New LORVAVEX.MINETRA.Satelites.ReciboNETCore.BusinessLayer.CLS_BitacoraBAL().GetentityObject(IdBitacora)
         Assert.Equal(2, Bitacora.NumRecinosGenerados)
         Assert.True(Bitacora.Completo)
+    End Sub
+
+    <Fact>
+    Public Sub FailingReceiptIsCountedAndTheRunGoesOn()
+        ' The second employee's total doesn't match percepciones minus deducciones: its CFDI can't be built.
+        Dim IdBitacora = ImportBatch("F" & Now.Ticks, SecondTotal:="800")
+
+        Dim Failed = Assert.Throws(Of Exception)(Sub() Generation(IdBitacora).GenerateRecibos())
+        Assert.Contains("Recibos sin generar: 1", Failed.Message)
+        Assert.Contains("PEPJ800102AB1: ", Failed.Message)
+        Assert.Equal({"1"}, Rows(IdBitacora, " and procesado = 1").HeaderTable.Rows.Cast(Of DataRow)().Select(Function(Row) Row("NumEmpleado").ToString()).Distinct())
+        Dim Bitacora = New LORVAVEX.MINETRA.Satelites.ReciboNETCore.BusinessLayer.CLS_BitacoraBAL().GetentityObject(IdBitacora)
+        Assert.Equal(1, Bitacora.NumRecinosGenerados)
+        Assert.False(Bitacora.Completo)
     End Sub
 
     <Fact>

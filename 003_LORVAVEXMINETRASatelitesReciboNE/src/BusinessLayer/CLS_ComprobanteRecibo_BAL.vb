@@ -1,13 +1,13 @@
-Imports System.IO
 Imports CrystalDecisions.CrystalReports.Engine
 Imports CrystalDecisions.Shared
+Imports LORVAVEX.EVRERA.BackgroundTask
 Imports LORVAVEX.EVRERA.GLOBAL
 Imports LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
 Imports LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects
 Imports LORVAVEX.MINETRA.Satelites.Facturak
 Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
 Imports LORVAVEX.MINETRA.WinForms.eBook
-Imports LORVAVEX.EVRERA.BackgroundTask
+Imports System.IO
 
 Namespace BusinessLayer
     ''' <summary>

@@ -1,9 +1,9 @@
+Imports LORVAVEX.EVRERA.BackgroundTask
 Imports LORVAVEX.EVRERA.DataAccess
 Imports LORVAVEX.MINETRA.CoreFoundation.Chk_Net.BusinessLayer
 Imports LORVAVEX.MINETRA.Satelites.Facturak.Business
 Imports LORVAVEX.MINETRA.Satelites.ReciboNETCore.EntityLayer
 Imports LORVAVEX.MINETRA.Satelites.ReciboNETCore.EntityLayer.Dto
-Imports LORVAVEX.EVRERA.BackgroundTask
 
 Namespace BusinessLayer.SendToGuardata
     ''' <summary>
@@ -17,8 +17,8 @@ Namespace BusinessLayer.SendToGuardata
         Public Property CallBack As CLS_BackgroundCallBack
 
         ''' <summary>
-        ''' Escribe el XML timbrado de cada recibo en la carpeta temporal (Temp\{UUID}.xml) y lo importa en el proyecto
-        ''' de Guardata, que se obtiene del servicio de licencias
+        ''' Escribe el XML timbrado de cada recibo en la carpeta temporal (Temp\{UUID}.xml) y lo
+        ''' importa en el proyecto de Guardata, que se obtiene del servicio de licencias
         ''' </summary>
         Public Sub SendRecibos2Guardata(ByVal Recibos As List(Of CLS_RecibosSelectDtoInfo))
             Dim Import2GuardataBAL As New CLS_Import2GuardataBAL

@@ -19,16 +19,7 @@ namespace LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer
         /// The named book; its Id is 0 when it is not registered.
         public CLS_BookInfo GetBook(string BookName)
         {
-            DataTable table = Data.Table("select cve_bloq, des_bloq, descripcion, fol_act from dbconf_bloq where des_bloq = @des_bloq", "@des_bloq", BookName);
-            var info = new CLS_BookInfo { Name = BookName };
-            if (table.Rows.Count > 0)
-            {
-                info.Id = Data.ToInt(table.Rows[0]["cve_bloq"]);
-                info.Description = table.Rows[0]["descripcion"] as string;
-                info.CurrentFolio = Data.ToInt(table.Rows[0]["fol_act"]);
-                info.TableName = GetTableName(info.Id);
-            }
-            return info;
+            return new CLS_BookInfo { Id = GetId(BookName), Name = BookName };
         }
 
         public string GetBookName(int BookId)

@@ -6,8 +6,5 @@ namespace LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects
     {
         public int Id { get; set; }
         public string Name { get; set; }
-        public string Description { get; set; }
-        public int CurrentFolio { get; set; }
-        public string TableName { get; set; }
     }
 }
