@@ -537,7 +537,7 @@ Namespace BusinessLayer
                                                       "",
                                                       "EXE",
                                                       $"{mDefaultReciboNetExe}",
-                                                      "&USR &PASS AAK",
+                                                      "&USR &PASS AAK2",
                                                       Nothing,
                                                       "http://www.youtube.com/watch?v=adJTE6wf0TI",
                                                       m_AssemblyName,
@@ -584,7 +584,7 @@ Namespace BusinessLayer
                                                       "",
                                                       "EXE",
                                                       $"{mDefaultReciboNetExe}",
-                                                      "&USR &PASS CCA",
+                                                      "&USR &PASS AAD",
                                                       EVRERA.BusinessLayer.CLS_Image.ConvertImageToByteArray(My.Resources.Email_Send, System.Drawing.Imaging.ImageFormat.Png),
                                                       "http://www.youtube.com/watch?v=RhkvHn2PlzU",
                                                       m_AssemblyName,
@@ -744,7 +744,7 @@ Namespace BusinessLayer
                     Dim MenusHijosCliente As New List(Of String)
                     ' Each caption in this list must match a menu option caption exactly as
                     ' stored, or the entry is dropped at the lookup below.
-                    MenusHijosCliente.Add("Importacion de recibos")
+                    MenusHijosCliente.Add("Importación de recibos")
 
                     Dim dtOpciones As DataTable = RibbonBAL.GetOptionMenu()
 

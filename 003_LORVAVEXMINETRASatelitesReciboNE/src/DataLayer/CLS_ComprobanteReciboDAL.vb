@@ -23,6 +23,8 @@ Namespace DataLayer
                 Cancelados.Merge(SqlHelper.ExecuteDatatable(String.Format("select d.*, @BookId as BookId, @BookId as CVE_BLOQ from {0} d where d.IsCancelled = 1 and d.NUM_DOC in (select ComprobanteId from erecibos where ComprobanteBookId = @BookId)", New CLS_Book().GetTableName(BookId)),
                                                              ConnectionString, New Dictionary(Of String, Object) From {{"@BookId", BookId}}))
             Next
+            ' Sin books de recibos la tabla lleva al menos las columnas que filtra y ordena la pantalla
+            If Cancelados.Columns.Count = 0 Then Array.ForEach({"IsCancelled", "FolioSeries", "FolioNumber"}, Sub(Name) Cancelados.Columns.Add(Name))
             Return Cancelados
         End Function
 
