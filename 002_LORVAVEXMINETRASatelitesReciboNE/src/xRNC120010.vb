@@ -149,7 +149,7 @@ Public Class xRNC120010
             ComboBoxEditPrintOrder2.Properties.Items.AddRange(listaOrden)
             ComboBoxEditPrintOrder2.SelectedIndex = 0
         Catch ex As Exception
-            MessageBox.Show(":{0}", ex.Message)
+            MessageBox.Show(String.Format(":{0}", ex.Message))
         End Try
     End Sub
     ''' <summary>
@@ -168,7 +168,7 @@ Public Class xRNC120010
             ComboBoxEditPrintOrder2.SelectedIndex = 0
 
         Catch ex As Exception
-            MessageBox.Show(":{0}", ex.Message)
+            MessageBox.Show(String.Format(":{0}", ex.Message))
         End Try
     End Sub
     ''' <summary>
