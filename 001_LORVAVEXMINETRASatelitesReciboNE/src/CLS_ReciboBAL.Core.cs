@@ -4,6 +4,7 @@ using System.Linq;
 using LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer;
 using LORVAVEX.MINETRA.CoreFoundation.eBook.EntityObjects;
 using LORVAVEX.EVRERA.BackgroundTask;
+using CFDLib.Entities.Complementos.Nomina12;
 
 namespace LORVAVEX.MINETRA.Satelites.ReciboNETCore.BusinessLayer
 {
@@ -62,6 +63,50 @@ namespace LORVAVEX.MINETRA.Satelites.ReciboNETCore.BusinessLayer
             // Campos del proceso de timbrado
             oBookStructure.AddField("procesado", "bit").AddField("ComprobanteId", "int").AddField("ComprobanteBookId", "int").AddField("Series_Folios", "varchar(300)").AddField("IsCanceled", "bit").AddField("Usuario", "varchar(300)");
             return oBookStructure;
+        }
+
+        /// <summary>
+        /// El complemento Nómina 1.2 de un recibo a partir de sus renglones de eRecibos: los campos de
+        /// encabezado se repiten en cada renglón y cada renglón es una línea de detalle (DD deducción,
+        /// DO otro pago, las demás percepción)
+        /// </summary>
+        public NominaEntity GetNominaEntity(DataRow[] Rows)
+        {
+            DataRow oRow = Rows[0];
+            Func<DataRow, string, string> Text = (r, f) => Convert.ToString(r[f]);
+            Func<DataRow, string, decimal> Amount = (r, f) => r[f] is DBNull ? 0m : Convert.ToDecimal(r[f]);
+            NominaEntity oNomina = new NominaEntity
+            {
+                TipoNomina = Text(oRow, "TipoNomina"), FechaPago = ParceDateNomina(Text(oRow, "FechaPago")), FechaInicialPago = ParceDateNomina(Text(oRow, "FechaInicialPago")),
+                FechaFinalPago = ParceDateNomina(Text(oRow, "FechaFinalPago")), NumDiasPagados = Convert.ToDecimal(oRow["NumDiasPagados"]), Total = Convert.ToDecimal(oRow["Total"])
+            };
+            oNomina.Emisor.RegistroPatronal = Text(oRow, "RegistroPatronal");
+            oNomina.Receptor = new ReceptorEntity
+            {
+                Curp = Text(oRow, "Curp"), NumSeguridadSocial = Text(oRow, "NumSeguridadSocial"), FechaInicioRelLaboral = oRow["FechaInicioRelLaboral"] is DBNull ? "" : ParceDateNomina(Text(oRow, "FechaInicioRelLaboral")),
+                Antiguedad = Text(oRow, "Antiguedad"), TipoContrato = Text(oRow, "TipoContrato"), Sindicalizado = Text(oRow, "Sindicalizado"), TipoJornada = Text(oRow, "TipoJornada"), TipoRegimen = Text(oRow, "TipoRegimen"),
+                NumEmpleado = Text(oRow, "NumEmpleado"), Departamento = Text(oRow, "Departamento"), Puesto = Text(oRow, "Puesto"), RiesgoPuesto = Text(oRow, "RiesgoPuesto"),
+                PeriodicidadPago = Text(oRow, "PeriodicidadPago"), Banco = Text(oRow, "Banco"), CuentaBancaria = Text(oRow, "CuentaBancaria"),
+                SalarioBaseCotApor = Amount(oRow, "SalarioBaseCotApor"), SalarioDiarioIntegrado = Amount(oRow, "SalarioDiarioIntegrado"), ClaveEntFed = Text(oRow, "ClaveEntFed")
+            };
+            foreach (DataRow oLine in Rows)
+            {
+                switch (Text(oLine, "TipoRegistro"))
+                {
+                    case "DD":
+                        oNomina.Deducciones.Deducciones.Add(new DeduccionEntity { TipoDeduccion = Text(oLine, "TipoPercepcion_Deduccion"), Clave = Text(oLine, "Clave"), Concepto = Text(oLine, "Concepto"),
+                            Importe = oLine["Importe"] is DBNull ? Amount(oLine, "ImporteGravado") + Amount(oLine, "ImporteExento") : Amount(oLine, "Importe") });
+                        break;
+                    case "DO":
+                        oNomina.OtrosPagos.Add(new OtroPagoEntity { TipoOtroPago = Text(oLine, "TipoPercepcion_Deduccion"), Clave = Text(oLine, "Clave"), Concepto = Text(oLine, "Concepto"), Importe = Amount(oLine, "Importe") });
+                        break;
+                    default:
+                        oNomina.Percepciones.Percepciones.Add(new PercepcionEntity { TipoPercepcion = Text(oLine, "TipoPercepcion_Deduccion"), Clave = Text(oLine, "Clave"), Concepto = Text(oLine, "Concepto"),
+                            ImporteGravado = Amount(oLine, "ImporteGravado"), ImporteExento = Amount(oLine, "ImporteExento") });
+                        break;
+                }
+            }
+            return oNomina;
         }
 
         /// <summary>

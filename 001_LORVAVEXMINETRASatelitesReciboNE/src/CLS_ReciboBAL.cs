@@ -173,8 +173,8 @@ namespace LORVAVEX.MINETRA.Satelites.ReciboNETCore.BusinessLayer
                 int sDiaPago = oFechaPago.Day;
                 int sMesPago = oFechaPago.Month;
                 int sAnoPago = oFechaPago.Year;
-                // Month and day are not zero-padded, so 5 March 2024 becomes "2024-3-5".
-                sResult = string.Format("{0}-{1}-{2}", sAnoPago, sMesPago, sDiaPago);
+                // Month and day are zero-padded, so 5 March 2024 becomes "2024-03-05".
+                sResult = string.Format("{0}-{1:00}-{2:00}", sAnoPago, sMesPago, sDiaPago);
             }
             catch (Exception ex)
             {

@@ -132,32 +132,7 @@ Public Class xRNC100010
     ''' </summary>
     Protected Overridable Function Stamp(ByVal ReciboBAL As ReciboNETCore.BusinessLayer.CLS_ReciboBAL, ByVal Emisor As CoreFoundation.eBook.EntityObjects.DefaultBooks.CLS_CompaniaInfo, ByVal Rows As DataRow()) As Facturak.CLS_ComprobanteInfo
         Dim Row = Rows(0)
-        Dim Nomina As New CFDLib.Entities.Complementos.Nomina12.NominaEntity With {.TipoNomina = Row("TipoNomina").ToString(),
-            .FechaPago = CDate(Row("FechaPago")).ToString("yyyy-MM-dd"), .FechaInicialPago = CDate(Row("FechaInicialPago")).ToString("yyyy-MM-dd"),
-            .FechaFinalPago = CDate(Row("FechaFinalPago")).ToString("yyyy-MM-dd"), .NumDiasPagados = Row("NumDiasPagados"), .Total = Row("Total")}
-        Nomina.Emisor = New CFDLib.Entities.Complementos.Nomina12.EmisorEntity With {.RegistroPatronal = Row("RegistroPatronal").ToString()}
-        Nomina.Receptor = New CFDLib.Entities.Complementos.Nomina12.ReceptorEntity With {.Curp = Row("Curp").ToString(), .NumSeguridadSocial = Row("NumSeguridadSocial").ToString(),
-            .FechaInicioRelLaboral = If(IsDBNull(Row("FechaInicioRelLaboral")), "", CDate(Row("FechaInicioRelLaboral")).ToString("yyyy-MM-dd")), .Antiguedad = Row("Antiguedad").ToString(),
-            .TipoContrato = Row("TipoContrato").ToString(), .Sindicalizado = Row("Sindicalizado").ToString(), .TipoJornada = Row("TipoJornada").ToString(), .TipoRegimen = Row("TipoRegimen").ToString(),
-            .NumEmpleado = Row("NumEmpleado").ToString(), .Departamento = Row("Departamento").ToString(), .Puesto = Row("Puesto").ToString(), .RiesgoPuesto = Row("RiesgoPuesto").ToString(),
-            .PeriodicidadPago = Row("PeriodicidadPago").ToString(), .Banco = Row("Banco").ToString(), .CuentaBancaria = Row("CuentaBancaria").ToString(),
-            .SalarioBaseCotApor = Val(Row("SalarioBaseCotApor").ToString()), .SalarioDiarioIntegrado = Val(Row("SalarioDiarioIntegrado").ToString()), .ClaveEntFed = Row("ClaveEntFed").ToString()}
-        Nomina.Percepciones = New CFDLib.Entities.Complementos.Nomina12.PercepcionesEntity With {.Percepciones = New List(Of CFDLib.Entities.Complementos.Nomina12.PercepcionEntity)}
-        Nomina.Deducciones = New CFDLib.Entities.Complementos.Nomina12.DeduccionesEntity With {.Deducciones = New List(Of CFDLib.Entities.Complementos.Nomina12.DeduccionEntity)}
-        Nomina.OtrosPagos = New List(Of CFDLib.Entities.Complementos.Nomina12.OtroPagoEntity)
-        For Each Line In Rows
-            Select Case Line("TipoRegistro").ToString()
-                Case "DD"
-                    Nomina.Deducciones.Deducciones.Add(New CFDLib.Entities.Complementos.Nomina12.DeduccionEntity With {.TipoDeduccion = Line("TipoPercepcion_Deduccion").ToString(),
-                        .Clave = Line("Clave").ToString(), .Concepto = Line("Concepto").ToString(), .Importe = If(IsDBNull(Line("Importe")), Val(Line("ImporteGravado").ToString()) + Val(Line("ImporteExento").ToString()), Val(Line("Importe").ToString()))})
-                Case "DO"
-                    Nomina.OtrosPagos.Add(New CFDLib.Entities.Complementos.Nomina12.OtroPagoEntity With {.TipoOtroPago = Line("TipoPercepcion_Deduccion").ToString(),
-                        .Clave = Line("Clave").ToString(), .Concepto = Line("Concepto").ToString(), .Importe = Val(Line("Importe").ToString())})
-                Case Else
-                    Nomina.Percepciones.Percepciones.Add(New CFDLib.Entities.Complementos.Nomina12.PercepcionEntity With {.TipoPercepcion = Line("TipoPercepcion_Deduccion").ToString(),
-                        .Clave = Line("Clave").ToString(), .Concepto = Line("Concepto").ToString(), .ImporteGravado = Val(Line("ImporteGravado").ToString()), .ImporteExento = Val(Line("ImporteExento").ToString())})
-            End Select
-        Next
+        Dim Nomina = ReciboBAL.GetNominaEntity(Rows)
         ReciboBAL.CalcularTotales(Nomina)
         Dim Operacion As New Facturak.CLS_OperacionInfo With {.InvoiceDate = Today, .FechaFactura = Now}
         Operacion.Detalle.Add(New Facturak.CLS_OperacionDetalleInfo With {.ClaveUnidad = "ACT", .ClaveProdServ = "84111505", .ObjetoImp = "01"})
