@@ -68,7 +68,7 @@ namespace LORVAVEX.MINETRA.Satelites.ReciboNETCore.BusinessLayer
         /// <summary>
         /// El complemento Nómina 1.2 de un recibo a partir de sus renglones de eRecibos: los campos de
         /// encabezado se repiten en cada renglón y cada renglón es una línea de detalle (DD deducción,
-        /// DO otro pago, las demás percepción)
+        /// DO otro pago, con su subsidio causado y su compensación de saldos a favor, las demás percepción)
         /// </summary>
         public NominaEntity GetNominaEntity(DataRow[] Rows)
         {
@@ -98,7 +98,9 @@ namespace LORVAVEX.MINETRA.Satelites.ReciboNETCore.BusinessLayer
                             Importe = oLine["Importe"] is DBNull ? Amount(oLine, "ImporteGravado") + Amount(oLine, "ImporteExento") : Amount(oLine, "Importe") });
                         break;
                     case "DO":
-                        oNomina.OtrosPagos.Add(new OtroPagoEntity { TipoOtroPago = Text(oLine, "TipoPercepcion_Deduccion"), Clave = Text(oLine, "Clave"), Concepto = Text(oLine, "Concepto"), Importe = Amount(oLine, "Importe") });
+                        oNomina.OtrosPagos.Add(new OtroPagoEntity { TipoOtroPago = Text(oLine, "TipoPercepcion_Deduccion"), Clave = Text(oLine, "Clave"), Concepto = Text(oLine, "Concepto"), Importe = Amount(oLine, "Importe"),
+                            SubsidioAlEmpleo = oLine["SubsidioCausado"] is DBNull ? null : new SubsidioAlEmpleoEntity { SubsidioCausado = Amount(oLine, "SubsidioCausado") },
+                            CompensacionSaldosAFavor = oLine["SaldoAFavor"] is DBNull ? null : new CompensacionSaldosAFavorEntity { SaldoAFavor = Amount(oLine, "SaldoAFavor"), Anio = (short)Amount(oLine, "Anio"), RemanenteSalFav = Amount(oLine, "RemanenteSalFav") } });
                         break;
                     default:
                         oNomina.Percepciones.Percepciones.Add(new PercepcionEntity { TipoPercepcion = Text(oLine, "TipoPercepcion_Deduccion"), Clave = Text(oLine, "Clave"), Concepto = Text(oLine, "Concepto"),

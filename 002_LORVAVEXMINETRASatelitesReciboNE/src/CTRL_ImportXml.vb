@@ -30,16 +30,17 @@ Public Class CTRL_ImportXml
             dialog_1.FilterIndex = 2
             dialog_1.Multiselect = True
             If dialog_1.ShowDialog() = DialogResult.OK Then
+                Me.GridControl1.DataSource = Nothing
                 If Not String.IsNullOrWhiteSpace(dialog_1.FileName) Then
 
                     SplashScreenManager1.ShowWaitForm()
                     SplashScreenManager1.SetWaitFormCaption("Importando archivo")
                     SplashScreenManager1.SetWaitFormDescription("Cargando y validando informacion")
 
-                    ' Only "Xml_3_2" runs an import. Any other value leaves BookDataSet as it was,
+                    ' "Xml_3_2" and "Xml_4_0" run an import. Any other value leaves BookDataSet as it was,
                     ' and the checks below run on it unchanged.
                     Select Case Version
-                        Case "Xml_3_2"
+                        Case "Xml_3_2", "Xml_4_0"
                             Dim ObjInterface As New LORVAVEX.MINETRA.Satelites.ReciboNETCore.Interfaces.CLS_InterfaceXml
                             ObjInterface.ImportDocument(dialog_1.FileNames, BookDataSet)
                     End Select

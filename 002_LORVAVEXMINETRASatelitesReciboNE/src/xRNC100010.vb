@@ -43,9 +43,12 @@ Public Class xRNC100010
         Dim Import As Form = GetImportForm()
         Import.ShowDialog()
         Dim Imported As LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_BookDataset = CallByName(Import, "Bookdataset", CallType.Get)
-        ' Only the stored receipts of the new batch are generated, as the log hands them.
+        ' Only the stored receipts of the new batch are generated, as the log hands them; a batch
+        ' that stored none leaves the screen as it was.
         If Imported IsNot Nothing AndAlso Imported.HeaderTable.Rows.Count > 0 Then
-            m_Bookdataset = New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_BookDataset("eRecibos", String.Format("IdBitacora = {0} and (procesado is null or procesado = 0)", Imported.HeaderTable.Rows(0)("IdBitacora")))
+            Dim Batch As New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_BookDataset("eRecibos", String.Format("IdBitacora = {0} and (procesado is null or procesado = 0)", Imported.HeaderTable.Rows(0)("IdBitacora")))
+            If Batch.HeaderTable.Rows.Count = 0 Then Return
+            m_Bookdataset = Batch
             m_IsGenerated = False
             ShowInformation()
         End If

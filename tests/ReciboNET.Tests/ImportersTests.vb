@@ -7,7 +7,8 @@ Imports NPOI.HSSF.UserModel
 
 ''' <summary>
 ''' Import of payroll files (issue 10): each layout imports two employees, the second with a broken
-''' field; the good receipt is stored, the bad one carries its error and the log entry counts both.
+''' field; the good receipt is stored, the bad one carries its error and the log entry counts both
+''' rows and the one receipt stored.
 ''' </summary>
 Public Class ImportersTests
     Implements IClassFixture(Of InstallFixture)
@@ -32,16 +33,17 @@ Public Class ImportersTests
         Assert.Contains(BadField, ds.HeaderTable.Rows(1)("ErrorMessage").ToString())
         Dim Bitacora = New CLS_BitacoraBAL().GetentityObject(CInt(ds.HeaderTable.Rows(0)("IdBitacora")))
         Assert.Equal(2, Bitacora.NumRegistros)
-        Assert.Equal(2, Bitacora.NumRecibos)
+        Assert.Equal(1, Bitacora.NumRecibos)
         Assert.True(Bitacora.HasError)
     End Sub
 
     <Theory>
     <InlineData("1.0", 2, "RFC MAL", "RFC")>
     <InlineData("1.2", 13, "999", "catalogo del SAT")>
+    <InlineData("1.0", 18, "", "Falta el valor de Total")>
     Public Sub Excel_StoresTheGoodReceipt_AndRefusesItsKeyOnceGenerated(Version As String, BadColumn As Integer, BadValue As String, BadMessage As String)
-        Dim Columns() As String = {"ClaveNomina", "TipoRegistro", "RFC", "RazonSocial", "NumEmpleado", "Curp", "FechaPago", "FechaInicialPago", "FechaFinalPago", "NumDiasPagados", "TipoRegimen", "PeriodicidadPago", "TipoNomina", "TipoPercepcion_Deduccion", "Clave", "Concepto", "ImporteGravado", "ImporteExento"}
-        Dim Good() As String = {Key, "DP", "PEPJ800101AB1", "Juan Perez", "1", "PEPJ800101HJCRRN01", "2016-07-15", "2016-07-01", "2016-07-15", "15", "02", "04", "O", "001", "001", "Sueldo", "1000", "0"}
+        Dim Columns() As String = {"ClaveNomina", "TipoRegistro", "RFC", "RazonSocial", "NumEmpleado", "Curp", "FechaPago", "FechaInicialPago", "FechaFinalPago", "NumDiasPagados", "TipoRegimen", "PeriodicidadPago", "TipoNomina", "TipoPercepcion_Deduccion", "Clave", "Concepto", "ImporteGravado", "ImporteExento", "Total"}
+        Dim Good() As String = {Key, "DP", "PEPJ800101AB1", "Juan Perez", "1", "PEPJ800101HJCRRN01", "2016-07-15", "2016-07-01", "2016-07-15", "15", "02", "04", "O", "001", "001", "Sueldo", "1000", "0", "1000"}
         Dim Bad() As String = Good.Clone()
         Bad(BadColumn) = BadValue : Bad(4) = "2"
         Dim FilePath = Path.Combine(Folder, Key & ".xls")
@@ -75,7 +77,7 @@ Public Class ImportersTests
     End Sub
 
     Private Function TxtReceipt(Version As String, Employee As String, FechaPago As String) As String
-        Dim Lines As New List(Of String) From {"FE|||||" & Key & "||||PEPJ800101AB1|Juan Perez", "FD|Nomina"}
+        Dim Lines As New List(Of String) From {"FE|||||" & Key & "||||PEPJ800101AB1|Juan Perez||||||||||||||1000", "FD|Nomina"}
         If Version = "1.0" Then
             Lines.Add(String.Format("GT||{0}|PEPJ800101HJCRRN01|02||{1}|2016-07-01|2016-07-15|15|||||||||04", Employee, FechaPago))
         Else

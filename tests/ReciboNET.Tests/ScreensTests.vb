@@ -36,6 +36,7 @@ Public Class ScreensTests
             Text.AppendLine(String.Format("RE|PEPJ800101HJCRRN01|||||||02|{0}||||04", Employee))
             Text.AppendLine("DP|001|001|Sueldo|1000|0")
             Text.AppendLine("DD|002|002|ISR|100")
+            Text.AppendLine("DO|002|002|Subsidio|0|50")
             Text.AppendLine("FR")
         Next
         IO.File.WriteAllText(FilePath, Text.ToString())
@@ -56,6 +57,10 @@ Public Class ScreensTests
         Return New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_BookDataset("eRecibos", "IdBitacora = " & IdBitacora & Filter)
     End Function
 
+    ''' <summary>
+    ''' The stamped receipt carries the subsidy of its DO 002 line, and its XML re-imports (AAH, Xml_4_0)
+    ''' with its UUID, the employee's name and every line.
+    ''' </summary>
     <Fact>
     Public Sub GenerationStampsStoresAndMarksEachReceiptOfTheBatch()
         Dim IdBitacora = ImportBatch("G" & Now.Ticks)
@@ -69,6 +74,15 @@ Public Class ScreensTests
             Dim Stored = New LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_ComprobanteBAL().GetComprobante(Receipt.Key)
             Assert.Equal(CInt(Receipt.First()("ComprobanteId")), Stored.Id)
             Assert.Equal(CInt(Receipt.First()("ComprobanteBookId")), Stored.ComprobanteBookId)
+            Assert.Contains("<nomina12:SubsidioAlEmpleo SubsidioCausado=""50.00"" />", Stored.CFDXML)
+            Dim FilePath = IO.Path.Combine(IO.Path.GetTempPath(), Receipt.Key & ".xml")
+            IO.File.WriteAllText(FilePath, Stored.CFDXML)
+            Dim Imported As LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_BookDataset = Nothing
+            Call New LORVAVEX.MINETRA.Satelites.ReciboNETCore.Interfaces.CLS_InterfaceXml().ImportDocument({FilePath}, Imported)
+            Dim Lines = Imported.HeaderTable.Rows.Cast(Of DataRow)()
+            Assert.Equal({"DP", "DD", "DO"}, Lines.Select(Function(Line) Line("TipoRegistro").ToString()))
+            Assert.All(Lines, Sub(Line) Assert.Equal({"", Receipt.Key, "Empleado " & Receipt.First()("NumEmpleado").ToString()}, {Line("ErrorMessage"), Line("UUID"), Line("RazonSocial")}.Select(Function(Value) Value.ToString())))
+            Assert.Equal(50D, CDec(Lines.Last()("SubsidioCausado")))
         Next
         Dim Bitacora = New LORVAVEX.MINETRA.Satelites.ReciboNETCore.BusinessLayer.CLS_BitacoraBAL().GetentityObject(IdBitacora)
         Assert.Equal(2, Bitacora.NumRecinosGenerados)

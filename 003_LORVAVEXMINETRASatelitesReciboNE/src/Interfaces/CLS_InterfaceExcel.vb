@@ -52,7 +52,7 @@ Namespace Interfaces
         ''' <summary>
         ''' Campos obligatorios cuando el layout o la linea los tiene.
         ''' </summary>
-        Private Shared ReadOnly RequiredFields() As String = {"ClaveNomina", "RFC", "RazonSocial", "NumEmpleado", "Curp", "FechaPago", "FechaInicialPago", "FechaFinalPago", "NumDiasPagados", "TipoRegimen", "PeriodicidadPago", "TipoNomina", "TipoPercepcion_Deduccion", "Clave", "Concepto"}
+        Private Shared ReadOnly RequiredFields() As String = {"ClaveNomina", "RFC", "RazonSocial", "NumEmpleado", "Curp", "FechaPago", "FechaInicialPago", "FechaFinalPago", "NumDiasPagados", "TipoRegimen", "PeriodicidadPago", "TipoNomina", "TipoPercepcion_Deduccion", "Clave", "Concepto", "Total"}
         Private Shared ReadOnly DateFields() As String = {"FechaPago", "FechaInicialPago", "FechaFinalPago", "FechaInicioRelLaboral"}
         Private Shared ReadOnly RfcFields() As String = {"RFC", "RfcPatronOrigen", "SubContratacionRfcLabora"}
 
@@ -116,13 +116,20 @@ Namespace Interfaces
         ''' no se guardan y quedan en BookDataSet con su ErrorMessage.
         ''' </summary>
         Public Sub SaveDocument(ByRef BookDataSet As CLS_BookDataset)
-            Dim Erroneos = (From Row In BookDataSet.HeaderTable.Rows.Cast(Of DataRow)() Where Row("ErrorMessage").ToString <> "" Select NumEmpleado = Row("NumEmpleado").ToString).ToList
+            Dim Erroneos = EmpleadosConError(BookDataSet)
             Dim Book As New CLS_BookDataset(BookName, "1 = 0")
             For Each Row As DataRow In BookDataSet.HeaderTable.Rows
                 If Not Erroneos.Contains(Row("NumEmpleado").ToString) Then Book.HeaderTable.ImportRow(Row)
             Next
             Book.Save()
         End Sub
+
+        ''' <summary>
+        ''' Empleados con algun renglon con error: sus recibos no se guardan.
+        ''' </summary>
+        Private Shared Function EmpleadosConError(ByVal BookDataSet As CLS_BookDataset) As List(Of String)
+            Return (From Row In BookDataSet.HeaderTable.Rows.Cast(Of DataRow)() Where Row("ErrorMessage").ToString <> "" Select NumEmpleado = Row("NumEmpleado").ToString).ToList
+        End Function
 
         ''' <summary>
         ''' Crea la entrada de la bitacora del archivo y el dataset vacio de eRecibos.
@@ -134,13 +141,15 @@ Namespace Interfaces
         End Function
 
         ''' <summary>
-        ''' Anota en la bitacora los renglones y recibos (empleados) leidos y si hubo errores, en sus
-        ''' renglones o en lineas del archivo que no llegaron a ser renglones (HasError).
+        ''' Anota en la bitacora los renglones leidos, los recibos (empleados) sin errores, que son los
+        ''' que se guardan, y si hubo errores, en sus renglones o en lineas del archivo que no llegaron
+        ''' a ser renglones (HasError).
         ''' </summary>
         Protected Sub CloseBitacora(ByVal BookDataSet As CLS_BookDataset, Optional ByVal HasError As Boolean = False)
             Dim Rows = BookDataSet.HeaderTable.Rows.Cast(Of DataRow)()
             Bitacora.NumRegistros = Rows.Count
-            Bitacora.NumRecibos = Rows.Select(Function(Row) Row("NumEmpleado").ToString).Distinct.Count
+            Dim Erroneos = EmpleadosConError(BookDataSet)
+            Bitacora.NumRecibos = Rows.Select(Function(Row) Row("NumEmpleado").ToString).Distinct.Count(Function(NumEmpleado) Not Erroneos.Contains(NumEmpleado))
             Bitacora.HasError = HasError OrElse Rows.Any(Function(Row) Row("ErrorMessage").ToString <> "")
             Call New CLS_BitacoraBAL().Save(Bitacora)
         End Sub

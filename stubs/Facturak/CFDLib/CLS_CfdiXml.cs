@@ -81,7 +81,9 @@ namespace LORVAVEX.MINETRA.Satelites.Facturak
                 nomina.Add(Node(Nomina + "Deducciones", "TotalOtrasDeducciones", N.Deducciones.TotalOtrasDeducciones, "TotalImpuestosRetenidos", N.Deducciones.TotalImpuestosRetenidos)
                     .AddAll(N.Deducciones.Deducciones.Select(d => Node(Nomina + "Deduccion", "TipoDeduccion", d.TipoDeduccion, "Clave", d.Clave, "Concepto", d.Concepto, "Importe", d.Importe))));
             if (N.OtrosPagos != null && N.OtrosPagos.Count > 0)
-                nomina.Add(new XElement(Nomina + "OtrosPagos", N.OtrosPagos.Select(o => Node(Nomina + "OtroPago", "TipoOtroPago", o.TipoOtroPago, "Clave", o.Clave, "Concepto", o.Concepto, "Importe", o.Importe))));
+                nomina.Add(new XElement(Nomina + "OtrosPagos", N.OtrosPagos.Select(o => Node(Nomina + "OtroPago", "TipoOtroPago", o.TipoOtroPago, "Clave", o.Clave, "Concepto", o.Concepto, "Importe", o.Importe).AddAll(new[] {
+                    o.SubsidioAlEmpleo == null ? null : Node(Nomina + "SubsidioAlEmpleo", "SubsidioCausado", o.SubsidioAlEmpleo.SubsidioCausado),
+                    o.CompensacionSaldosAFavor == null ? null : Node(Nomina + "CompensacionSaldosAFavor", "SaldoAFavor", o.CompensacionSaldosAFavor.SaldoAFavor, "Año", o.CompensacionSaldosAFavor.Anio, "RemanenteSalFav", o.CompensacionSaldosAFavor.RemanenteSalFav) }))));
             return nomina;
         }
 

@@ -91,5 +91,19 @@ namespace CFDLib.Entities.Complementos.Nomina12
         public string Clave { get; set; }
         public string Concepto { get; set; }
         public decimal Importe { get; set; }
+        public SubsidioAlEmpleoEntity SubsidioAlEmpleo { get; set; }
+        public CompensacionSaldosAFavorEntity CompensacionSaldosAFavor { get; set; }
+    }
+
+    public class SubsidioAlEmpleoEntity
+    {
+        public decimal SubsidioCausado { get; set; }
+    }
+
+    public class CompensacionSaldosAFavorEntity
+    {
+        public decimal SaldoAFavor { get; set; }
+        public short Anio { get; set; }
+        public decimal RemanenteSalFav { get; set; }
     }
 }
