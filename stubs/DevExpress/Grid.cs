@@ -51,7 +51,7 @@ namespace DevExpress.XtraGrid
             object result;
             switch (SummaryType)
             {
-                case SummaryItemType.Count: result = list.Count; break;
+                case SummaryItemType.Count: result = values.Count(); break; // the rows, empty values too
                 case SummaryItemType.Sum: result = list.Sum(v => Convert.ToDecimal(v)); break;
                 case SummaryItemType.Average: result = list.Count == 0 ? 0m : list.Average(v => Convert.ToDecimal(v)); break;
                 case SummaryItemType.Min: result = list.Count == 0 ? null : list.Min(); break;

@@ -21,7 +21,7 @@ Namespace Interfaces
         Private Shared ReadOnly Names As New Dictionary(Of String, String)(StringComparer.OrdinalIgnoreCase) From {
             {"folio", "NoControl"}, {"TipoCambio", "TipodeCambio"}, {"metodoDePago", "MetodoPago"},
             {"condicionesDePago", "CondicionPago"}, {"formaDePago", "FormaPago"}, {"nombre", "RazonSocial"},
-            {"descripcion", "ConceptoPago"}, {"CLABE", "CuentaBancaria"},
+            {"descripcion", "ConceptoPago"}, {"CLABE", "CuentaBancaria"}, {"DomicilioFiscalReceptor", "CodigoPostal"},
             {"TipoPercepcion", "TipoPercepcion_Deduccion"}, {"TipoDeduccion", "TipoPercepcion_Deduccion"}, {"TipoOtroPago", "TipoPercepcion_Deduccion"}, {"Año", "Anio"},
             {"Descuento", "ImporteMonetario"}, {"Dias", "HorasExtrasDias"}, {"TipoHoras", "TipoHorasExtras"},
             {"HorasExtra", "HorasExtras"}, {"ImportePagado", "HorasExtrasImportePagado"}}
