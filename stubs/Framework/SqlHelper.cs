@@ -1,7 +1,9 @@
 // Stand-in for the LORVAVEX framework's data layer (LORVAVEX.EVRERA.DataAccess / LORVAVEX.PROCNASA.DataAccess):
 // SqlHelper runs the given statements on the local PostgreSQL (the stand-in for SQL Server) through Npgsql.
-// It drops T-SQL [ ] identifier quotes and rewrites nothing else. While CHKConnections is set, every call
-// of that flow runs on its connection and transaction. The PROCNASA class derives from the EVRERA one: one body, one shared state.
+// It drops T-SQL [ ] identifier quotes; a T-SQL batch (IF … BEGIN … END, a table variable, DECLARE/SET/EXEC)
+// runs through TSqlBatch, which translates the batch forms of the given statements and no others; nothing else
+// is rewritten. While CHKConnections is set, every call of that flow (a batch too) runs on its connection and transaction.
+// The PROCNASA class derives from the EVRERA one: one body, one shared state.
 //
 // New SQL passes its values as parameters: @name placeholders in the statement and a dictionary of values,
 //   SqlHelper.ExecuteDatatable("select * from erecibos where num_doc = @p1", cs, New Dictionary(Of String, Object) From {{"@p1", 5}})
@@ -75,15 +77,19 @@ namespace LORVAVEX.EVRERA.DataAccess
                 if (chk == null) cn.Open();
                 // As on SQL Server, a failing statement inside the transaction undoes only itself.
                 else chk.Transaction.Save("sqlhelper");
-                using (var command = new NpgsqlCommand(DropBrackets(sql), cn, chk?.Transaction) { CommandTimeout = timeout })
+                Func<string, NpgsqlCommand> newCommand = text =>
                 {
+                    var command = new NpgsqlCommand(DropBrackets(text), cn, chk?.Transaction) { CommandTimeout = timeout };
                     if (parameters != null)
                         foreach (var p in parameters)
                             command.Parameters.AddWithValue(p.Key.TrimStart('@', ':'), p.Value ?? DBNull.Value);
-                    var result = execute(command);
-                    chk?.Transaction.Release("sqlhelper");
-                    return result;
-                }
+                    return command;
+                };
+                T result;
+                if (TSqlBatch.IsBatch(sql)) result = TSqlBatch.Run(sql, newCommand, execute);
+                else using (var command = newCommand(sql)) result = execute(command);
+                chk?.Transaction.Release("sqlhelper");
+                return result;
             }
             catch (PostgresException) when (chk != null)
             {

@@ -1,8 +1,9 @@
 #!/bin/bash
 # Stand-in database set-up: starts the local PostgreSQL (the stand-in for SQL Server), creates the
 # role and the databases the program reaches (main, Guardata, Cancelanet) and loads the stand-in
-# schema files stubs/db/*.sql in name order into each of them. Safe to run again; --reset
-# drops and re-creates the databases.
+# schema files stubs/db/*.sql in name order into each of them (00_compat.sql: the objects the given
+# T-SQL needs, sysobjects through the citext extension). Safe to run again; --reset drops and
+# re-creates the databases.
 set -e
 cd "$(dirname "$0")"
 if ! pg_lsclusters -h 2>/dev/null | grep -q online; then

@@ -36,7 +36,7 @@ Public Class CoreTests
     ''' Stores one stamped receipt of the month: its CFDI (percepcion 001 and deduccion 002) through
     ''' Facturak and its rows in erecibos. Returns (ComprobanteId, BookId).
     ''' </summary>
-    Private Shared Function AddRecibo(Anio As Integer, Mes As Integer, NumEmpleado As String, Sueldo As Decimal, ISR As Decimal, Optional Cancelado As Boolean = False) As Integer()
+    Friend Shared Function AddRecibo(Anio As Integer, Mes As Integer, NumEmpleado As String, Sueldo As Decimal, ISR As Decimal, Optional Cancelado As Boolean = False) As Integer()
         Dim Fecha As String = $"{Anio}-{Mes:00}-15T12:00:00"
         Dim Cfd = New CLS_ComprobanteBAL().GuardarComprobanteTimbrado(
             $"<cfdi:Comprobante xmlns:cfdi=""http://www.sat.gob.mx/cfd/4"" Version=""4.0"" Serie=""N"" Folio=""{NumEmpleado}{Mes}"" Fecha=""{Fecha}"" Total=""{Sueldo - ISR}"">" &

@@ -43,9 +43,10 @@ End Class
 ''' <summary>
 ''' Message boxes and modal screens block: this closes each one the code shows while an action runs
 ''' and gives back what was shown (a message box's text, or the form itself, seen by Inspect first).
+''' A message box is answered with Answer when one is given.
 ''' </summary>
 Friend Module ShownDialogs
-    Friend Function Run(ByVal Action As Action, Optional ByVal Inspect As Action(Of System.Windows.Forms.Form) = Nothing) As List(Of Object)
+    Friend Function Run(ByVal Action As Action, Optional ByVal Inspect As Action(Of System.Windows.Forms.Form) = Nothing, Optional ByVal Answer As System.Windows.Forms.DialogResult = System.Windows.Forms.DialogResult.None) As List(Of Object)
         Dim Shown As New List(Of Object)
         Using Closer As New System.Windows.Forms.Timer With {.Interval = 300}
             AddHandler Closer.Tick, Sub()
@@ -54,7 +55,7 @@ Friend Module ShownDialogs
                                             Dim Text = Open.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
                                             If Text Is Nothing AndAlso Inspect IsNot Nothing Then Inspect(Open)
                                             Shown.Add(If(Text Is Nothing, Open, Text.GetValue(Open)))
-                                            Open.Close()
+                                            If Text IsNot Nothing AndAlso Answer <> System.Windows.Forms.DialogResult.None Then Open.DialogResult = Answer Else Open.Close()
                                         Next
                                     End Sub
             Closer.Start()
