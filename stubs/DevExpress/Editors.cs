@@ -523,7 +523,7 @@ namespace DevExpress.XtraEditors
         protected readonly CheckedListBox list;
         public BaseCheckedListBoxControl()
         {
-            list = new CheckedListBox { Dock = DockStyle.Fill, CheckOnClick = true };
+            list = new CheckedListBox { Dock = DockStyle.Fill, CheckOnClick = true, IntegralHeight = false };
             list.ItemCheck += (s, e) => ((CheckedListBoxItem)list.Items[e.Index]).CheckState = e.NewValue;
             Controls.Add(list);
             Items = new CheckedListBoxItemCollection(list);

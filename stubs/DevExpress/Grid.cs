@@ -750,14 +750,13 @@ namespace DevExpress.XtraGrid.Views.Base
             using (var file = File.Create(filePath)) book.Write(file);
         }
 
-        // Shows the visible columns and shown rows in a print preview window.
+        // Shows the visible columns and shown rows in a print preview window. Mono's print preview prints
+        // through PrintDocument.Print, which needs an installed printer: the pages are drawn here on letter-sized images.
         public void ShowPrintPreview()
         {
             var columns = ExportColumns.ToList();
             int next = 0;
-            var document = new PrintDocument { DocumentName = Name };
-            document.BeginPrint += (s, e) => next = 0;
-            document.PrintPage += (s, e) =>
+            PrintPageEventHandler printPage = (s, e) =>
             {
                 var font = SystemFonts.DefaultFont;
                 using (var bold = new Font(font, FontStyle.Bold))
@@ -781,7 +780,21 @@ namespace DevExpress.XtraGrid.Views.Base
                     e.HasMorePages = next < rows.Count;
                 }
             };
-            var preview = new PrintPreviewDialog { Document = document, Width = 900, Height = 700 };
+            var pages = new FlowLayoutPanel { Dock = DockStyle.Fill, AutoScroll = true, BackColor = Color.Gray };
+            for (bool more = true; more; )
+            {
+                var page = new Bitmap(850, 1100);
+                using (var graphics = Graphics.FromImage(page))
+                {
+                    graphics.Clear(Color.White);
+                    var e = new PrintPageEventArgs(graphics, new Rectangle(100, 100, 650, 900), new Rectangle(0, 0, 850, 1100), null);
+                    printPage(this, e);
+                    more = e.HasMorePages;
+                }
+                pages.Controls.Add(new PictureBox { Image = page, SizeMode = PictureBoxSizeMode.AutoSize });
+            }
+            var preview = new Form { Text = "Vista previa", Width = 900, Height = 700 };
+            preview.Controls.Add(pages);
             preview.Show();
         }
 
@@ -878,7 +891,7 @@ namespace DevExpress.XtraGrid.Views.Grid
         {
             previewColumn = null;
             if (!OptionsView.ShowPreview || string.IsNullOrEmpty(PreviewFieldName)) return;
-            previewColumn = new DataGridViewTextBoxColumn { HeaderText = PreviewFieldName, Width = 300, ReadOnly = true, AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill };
+            previewColumn = new DataGridViewTextBoxColumn { HeaderText = PreviewFieldName, MinimumWidth = 300, ReadOnly = true, AutoSizeMode = DataGridViewAutoSizeColumnMode.Fill };
             grid.Columns.Add(previewColumn);
         }
 

@@ -51,9 +51,10 @@ namespace LORVAVEX.MINETRA.Satelites.Facturak
             };
         }
 
-        /// Writes the status the SAT query gave (vigente or cancelled) and the PDF file field.
+        /// Writes the status the SAT query gave (vigente or cancelled, dated now when not dated yet) and the PDF file field.
         public int UpdateStatusComprobante(CLS_ComprobanteInfo ComprobanteInfo)
         {
+            if (ComprobanteInfo.isCancelledSAT && ComprobanteInfo.CancelledOnSAT == DateTime.MinValue) ComprobanteInfo.CancelledOnSAT = DateTime.Now;
             return Db.NonQuery(string.Format("update {0} set IsCancelled = @IsCancelled, CancelledOn = @CancelledOn, IsCancelledSAT = @IsCancelledSAT, CancelledOnSAT = @CancelledOnSAT, " +
                 "EsCancelable = @EsCancelable, EstatusCancelacion = @EstatusCancelacion, FechaActualizacionSAT = @FechaActualizacionSAT, PDFFile = @PDFFile where num_doc = @Id",
                 GetTableName(ComprobanteInfo.ComprobanteBookId)), ConnectionString,

@@ -45,14 +45,15 @@ Public Class DevExpressTests
     End Sub
 
     ''' <summary>
-    ''' Vista Previa on the log screen runs its handler, which opens the print preview of the grid.
+    ''' Vista Previa on the log screen runs its handler, which opens the print preview of the grid with its pages.
     ''' </summary>
     <Fact>
     Public Sub PreviewButtonOpensThePrintPreview()
         Using Screen As New xRNC110010()
-            Dim Before = Application.OpenForms.OfType(Of PrintPreviewDialog)().ToList()
+            Dim Before = Application.OpenForms.Cast(Of Form)().ToList()
             Click(Screen, "PreviewBarButtonItem")
-            Dim Preview = Application.OpenForms.OfType(Of PrintPreviewDialog)().Except(Before).Single()
+            Dim Preview = Application.OpenForms.Cast(Of Form)().Except(Before).Single()
+            Assert.NotEmpty(Find(Of PictureBox)(Preview))
             Preview.Close()
         End Using
     End Sub

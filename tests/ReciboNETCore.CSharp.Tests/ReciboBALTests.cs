@@ -179,7 +179,7 @@ namespace ReciboNETCore.CSharp.Tests
         public void GETRecibosAndUpdateComprobante_SynchronizeTheCancellationsOfTheProject()
         {
             string[] UUIDs = { Guid.NewGuid().ToString(), Guid.NewGuid().ToString(), Guid.NewGuid().ToString() };
-            new CLS_BookStructure("eFact_Cfds209109", "", "ReciboNET").AddField("UUID", "varchar(36)").AddField("IsCancelled", "bit").Create();
+            new CLS_BookStructure("eFact_Cfds209109", "", "ReciboNET").AddField("UUID", "varchar(36)").AddField("IsCancelled", "bit").AddField("IsCancelledSAT", "bit").AddField("CancelledOnSAT", "datetime").Create();
             var Cfds = new CLS_BookDataset("eFact_Cfds209109", "1 = 0");
             foreach (string UUID in UUIDs.Take(2)) { DataRow Cfd = Cfds.HeaderTable.Rows.Add(); Cfd["UUID"] = UUID; Cfd["IsCancelled"] = 0; }
             Cfds.Save();
@@ -200,6 +200,7 @@ namespace ReciboNETCore.CSharp.Tests
             Assert.Equal(new object[] { UUIDs[0], Cfds.HeaderTable.Rows[0]["NUM_DOC"], Cfds.BookId, "XAXX010101000" }, new[] { Recibo["UUID"], Recibo["ID"], Recibo["BookId"], Recibo["RFCTRABAJADOR"] });
             ReciboBAL.UpdateComprobante(CallBack, 2091, 9, string.Format("''{0}''", UUIDs[0]));
             Assert.Equal(new object[] { 1, 0 }, new CLS_BookDataset("eFact_Cfds209109", "UUID in ('" + UUIDs[0] + "', '" + UUIDs[1] + "')").HeaderTable.Rows.Cast<DataRow>().Select(r => r["IsCancelled"]));
+            Assert.Equal(new[] { true, false }, new CLS_BookDataset("eFact_Cfds209109", "UUID in ('" + UUIDs[0] + "', '" + UUIDs[1] + "')").HeaderTable.Rows.Cast<DataRow>().Select(r => r["CancelledOnSAT"] is DateTime));
             ReciboBAL.GETRecibos(CallBack, 2091, 9, null);
             Assert.Equal(new[] { "INIT", "LOADDATA", "FINISHED", "INIT", "FINISHED", "INIT", "ERROR", "FINISHED" }, Steps.Select(e => e.Response.StepCustom));
         }

@@ -141,7 +141,8 @@ namespace LORVAVEX.MINETRA.Satelites.ReciboNETCore.DataLayer
             if (iBookId <= 0 || UUIDs.Length == 0) return 0;
             string sIn = string.Join(", ", UUIDs.Select((u, i) => "@UUID" + i));
             object[] oParameters = UUIDs.SelectMany((u, i) => new object[] { "@UUID" + i, u }).ToArray();
-            int iResult = NonQuery(string.Format("update dbENC{0} set IsCancelled = 1 where UUID in ({1})", iBookId, sIn), oParameters);
+            int iResult = NonQuery(string.Format("update dbENC{0} set IsCancelled = 1, IsCancelledSAT = 1, CancelledOnSAT = @CancelledOnSAT where UUID in ({1})", iBookId, sIn),
+                oParameters.Concat(new object[] { "@CancelledOnSAT", DateTime.Now }).ToArray());
             NonQuery(string.Format("update erecibos set IsCanceled = 1 where UUID in ({0})", sIn), oParameters);
             return iResult;
         }

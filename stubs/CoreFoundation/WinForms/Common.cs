@@ -88,7 +88,7 @@ namespace LORVAVEX.MINETRA.WinForms.Common.Classes
             {
                 if (dialog.ShowDialog() != DialogResult.OK) return;
                 Grid.ExportToXls(dialog.FileName);
-                Process.Start(dialog.FileName);
+                try { Process.Start(dialog.FileName); } catch (System.ComponentModel.Win32Exception) { }
             }
         }
     }

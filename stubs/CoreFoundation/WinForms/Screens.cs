@@ -1,5 +1,5 @@
 // Stand-ins for screens of other suite products opened by the module: the generic book record
-// editor xEBC110014 (shows and saves the records of BookId; only the record DocumentNumber, or a
+// editor xEBC110014 (shows, adds and saves the records of BookId; only the record DocumentNumber, or a
 // single record, when OnlyOneDocument), the project picker xCNC120011 (the projects of the local
 // Projects.sys) and the install progress xFrmProgress (the install's progress table).
 using System;
@@ -14,7 +14,8 @@ namespace LORVAVEX.MINETRA.WinForms.eBook
 {
     public class xEBC110014 : Form
     {
-        private readonly DataGridView m_Grid = new DataGridView { Dock = DockStyle.Fill };
+        private readonly DataGridView m_Grid = new DataGridView { Dock = DockStyle.Fill, AllowUserToAddRows = false };
+        private readonly Button m_New = new Button { Text = "Nuevo", Dock = DockStyle.Bottom };
         private CLS_BookDataset m_Dataset;
 
         public xEBC110014()
@@ -27,8 +28,11 @@ namespace LORVAVEX.MINETRA.WinForms.eBook
                 m_Dataset.Save();
                 MessageBox.Show("Información guardada.", Text);
             };
+            // Under Mono a bound grid's own new row loses what is typed in it: a record is added with Nuevo.
+            m_New.Click += (s, e) => { m_Dataset.HeaderTable.Rows.Add(m_Dataset.HeaderTable.NewRow()); m_New.Enabled = !OnlyOneDocument; };
             Controls.Add(m_Grid);
             Controls.Add(save);
+            Controls.Add(m_New);
         }
 
         public int BookId { get; set; }
@@ -42,8 +46,7 @@ namespace LORVAVEX.MINETRA.WinForms.eBook
             Text = name;
             m_Dataset = DocumentNumber > 0 ? new CLS_BookDataset(name, "num_doc = " + DocumentNumber) : new CLS_BookDataset(name);
             m_Grid.DataSource = m_Dataset.HeaderTable;
-            m_Grid.AllowUserToAddRows = !OnlyOneDocument || m_Dataset.HeaderTable.Rows.Count == 0;
-            m_Grid.UserAddedRow += (s, a) => m_Grid.AllowUserToAddRows = !OnlyOneDocument;
+            m_New.Enabled = !OnlyOneDocument || m_Dataset.HeaderTable.Rows.Count == 0;
             base.OnLoad(e);
             foreach (string column in new[] { "cve_enc", "num_doc" })
                 if (m_Grid.Columns.Contains(column)) m_Grid.Columns[column].ReadOnly = true;
