@@ -516,13 +516,15 @@ namespace DevExpress.XtraGrid.Views.Base
         object GetValue(object row, int listIndex, GridColumn column)
         {
             if (column == null) return null;
-            if (column.UnboundType != UnboundColumnType.Bound)
+            var p = properties.Find(column.FieldName, true);
+            // A column typed unbound whose field the source has shows that field.
+            if (column.UnboundType != UnboundColumnType.Bound && p == null)
             {
                 var e = new CustomColumnDataEventArgs(column, listIndex, row, null, true);
                 CustomUnboundColumnData?.Invoke(this, e);
                 return e.Value;
             }
-            return properties.Find(column.FieldName, true)?.GetValue(row);
+            return p?.GetValue(row);
         }
 
         string GetDisplayText(object row, int listIndex, GridColumn column)
@@ -627,6 +629,8 @@ namespace DevExpress.XtraGrid.Views.Base
             else if (col == selectorColumn) e.Value = IsRowSelected(h);
             else if (col.Tag is GridColumn c) e.Value = GetRowCellValue(h, c);
             else e.Value = ExtraColumnValue(h, col);
+            // The book stand-in keeps bit fields as integers: a check box shows a value other than 0 ticked.
+            if (col is DataGridViewCheckBoxColumn && e.Value is IConvertible && !(e.Value is bool)) e.Value = Convert.ToString(e.Value) != "0";
         }
 
         void CellValuePushed(object sender, DataGridViewCellValueEventArgs e)
