@@ -629,8 +629,8 @@ namespace DevExpress.XtraGrid.Views.Base
             else if (col == selectorColumn) e.Value = IsRowSelected(h);
             else if (col.Tag is GridColumn c) e.Value = GetRowCellValue(h, c);
             else e.Value = ExtraColumnValue(h, col);
-            // The book stand-in keeps bit fields as integers: a check box shows a value other than 0 ticked.
-            if (col is DataGridViewCheckBoxColumn && e.Value is IConvertible && !(e.Value is bool)) e.Value = Convert.ToString(e.Value) != "0";
+            // The book stand-in keeps bit fields as integers: a check box shows a value other than 0 ticked, an empty one not.
+            if (col is DataGridViewCheckBoxColumn && !(e.Value is bool)) e.Value = e.Value != null && !(e.Value is DBNull) && Convert.ToString(e.Value) != "0";
         }
 
         void CellValuePushed(object sender, DataGridViewCellValueEventArgs e)
@@ -667,7 +667,6 @@ namespace DevExpress.XtraGrid.Views.Base
                     e.Value = GetRowCellDisplayText(h, c);
                     e.FormattingApplied = true;
                 }
-                else if (e.Value == null || e.Value is DBNull) { e.Value = false; e.FormattingApplied = true; }
             }
             StyleRow(h, e.CellStyle);
         }
