@@ -255,7 +255,7 @@ Public Class CLS_FalsosCancelados
                             If CType(drComprobante("IsCancelled"), Boolean) AndAlso StatusInfo.Estado = "Vigente" Then
                                 Message = "Cancelado en el sistema pero Vigente en el SAT"
                             End If
-                            If Not drComprobante("IsCancelled") AndAlso StatusInfo.Estado = "Cancelado" Then
+                            If Not CType(drComprobante("IsCancelled"), Boolean) AndAlso StatusInfo.Estado = "Cancelado" Then
                                 Message = "Vigente en el sistema pero Cancelado en el SAT"
                             End If
                             If Not String.IsNullOrEmpty(Message) Then

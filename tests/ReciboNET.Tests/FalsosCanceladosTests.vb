@@ -20,12 +20,16 @@ Public Class FalsosCanceladosTests
 
     <Fact>
     Public Sub YearRun_RecordsTheReceiptCancelledAtTheSATOnly_OnceAfterTwoRuns_AndShowsItInTheReport()
-        ' Two valid receipts of a year only this test uses; the second is cancelled at the SAT stand-in only.
+        ' Valid receipts of a year only this test uses; the second is cancelled at the SAT stand-in only.
         Dim Comprobantes As New CLS_ComprobanteBAL
         Dim Stored = Function(Recibo As Integer()) Comprobantes.GetComprobante(New CLS_ComprobanteInfo With {.Id = Recibo(0), .ComprobanteBookId = Recibo(1)})
         Dim Vigente = Stored(CoreTests.AddRecibo(2084, 1, "1", 1000D, 100D))
         Dim Falso = Stored(CoreTests.AddRecibo(2084, 1, "2", 500D, 50D))
         Comprobantes.CancelaCFDI(Falso, Nothing, "02", "", False)
+        ' A third is cancelled in the system and at the SAT alike: no disagreement.
+        Dim Ambos = Stored(CoreTests.AddRecibo(2084, 1, "3", 200D, 20D))
+        Ambos.IsCancelled = True
+        Comprobantes.CancelaCFDIRetry(Ambos, "02", "", False)
 
         Dim Report As DataTable = Nothing
         Dim Run = Function() ShownDialogs.Run(Sub() Call New LORVAVEX.MINETRA.Satelites.ReciboNET.CLS_FalsosCancelados With {.processAllCfdis = True}.RunProcess(2084, 0),
@@ -37,6 +41,7 @@ Public Class FalsosCanceladosTests
                      {Row("Anio"), Row("Mes"), Row("ReceptorRFC"), Row("ReceptorRazonSocial"), Row("FolioSeries"), Row("FolioNumbers"), Row("EstatusSistema"), Row("EstatusSAT"), Row("Mensaje")})
         Assert.Equal(1, CInt(Row("Procesado")))
         Assert.Empty(Falsos(Vigente.UUID).Rows)
+        Assert.Empty(Falsos(Ambos.UUID).Rows)
         Assert.Single(Report.Select(String.Format("UUID = '{0}'", Falso.UUID)))
 
         ' The second run updates the row instead of adding one.

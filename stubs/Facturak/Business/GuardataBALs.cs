@@ -218,7 +218,7 @@ namespace LORVAVEX.MINETRA.Satelites.Facturak.Business
 
         public void FillAdditionalBooks(string Origen, string FileName, List<bool> AdditionalImportation)
         {
-            if (AdditionalImportation.Any(flag => flag)) throw new NotImplementedException("issue 7");
+            if (AdditionalImportation.Any(flag => flag)) throw new NotImplementedException("Guardata: este sustituto no escribe los libros de catálogos adicionales (clientes, proveedores, trabajadores, productos).");
         }
     }
 
