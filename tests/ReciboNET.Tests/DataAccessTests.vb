@@ -44,24 +44,12 @@ Public Class DataAccessTests
                          create table dbenc7 (num_doc int, receptorrfc varchar(13), folioseries varchar(10), folionumber int);
                          insert into dbenc7 values (3, 'AAA010101AAA', 'A', 15);",
             Sub()
-                Dim Shown As New List(Of String)
-                Using Menu As New LORVAVEX.MINETRA.Satelites.ReciboNET.xRNM100010, Answer As New Timer With {.Interval = 200}
-                    AddHandler Answer.Tick, Sub()
-                                                For Each Open In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList()
-                                                    ' Mono's message box keeps its text in this field.
-                                                    Dim Text = CStr(Open.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Open))
-                                                    If Text.StartsWith("Con este proceso") Then
-                                                        Open.DialogResult = DialogResult.Yes
-                                                    Else
-                                                        Shown.Add(Text.Trim())
-                                                        Open.Close()
-                                                    End If
-                                                Next
-                                            End Sub
-                    Answer.Start()
-                    Menu.GetType().GetMethod("BarButtonItem1_ItemClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Menu, {Nothing, Nothing})
+                Dim Shown As List(Of Object)
+                Using Menu As New LORVAVEX.MINETRA.Satelites.ReciboNET.xRNM100010
+                    Shown = ShownDialogs.Run(Sub() Menu.GetType().GetMethod("BarButtonItem1_ItemClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Menu, {Nothing, Nothing}), Answer:=DialogResult.Yes)
                 End Using
-                Assert.Equal({"11"}, Shown)
+                Assert.StartsWith("Con este proceso", CStr(Shown(0)))
+                Assert.Equal({"11"}, Shown.Skip(1).Select(Function(Text) CStr(Text).Trim()))
                 Dim Rows = SqlHelper.ExecuteDatatable("select cve_enc, num_doc, procesado, comprobanteid, comprobantebookid from erecibos order by cve_enc", CONFIG.SystemConnectionString).Rows
                 Assert.Equal({"1 1 1 3 7", "2 2 0 0 0", "3 3 0 0 0"}, Rows.Cast(Of DataRow).Select(Function(r) String.Join(" ", r.ItemArray)))
             End Sub)

@@ -22,24 +22,9 @@ Public Class InstallTests
     ''' the other message boxes it shows.
     ''' </summary>
     Private Shared Function RunCHK() As List(Of String)
-        Dim Messages As New List(Of String)
-        Using Answer As New Timer With {.Interval = 200}
-            AddHandler Answer.Tick, Sub()
-                                        For Each Open In Application.OpenForms.Cast(Of Form)().Where(Function(f) f.Modal).ToList()
-                                            ' Mono's message box keeps its text in this field.
-                                            Dim Text = CStr(Open.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Open))
-                                            If Text.StartsWith("Con este proceso") Then
-                                                Open.DialogResult = DialogResult.Yes
-                                            Else
-                                                Messages.Add(Text)
-                                                Open.Close()
-                                            End If
-                                        Next
-                                    End Sub
-            Answer.Start()
-            Call New LORVAVEX.MINETRA.Satelites.ReciboNET.Classes.CLS_MenuOption("RECIBONET_CHK").PerformOption()
-        End Using
-        Return Messages
+        Dim Shown = ShownDialogs.Run(Sub() Call New LORVAVEX.MINETRA.Satelites.ReciboNET.Classes.CLS_MenuOption("RECIBONET_CHK").PerformOption(), Answer:=DialogResult.Yes)
+        Assert.StartsWith("Con este proceso", CStr(Shown(0)))
+        Return Shown.Skip(1).Select(Function(Text) CStr(Text)).ToList()
     End Function
 
     ''' <summary>
