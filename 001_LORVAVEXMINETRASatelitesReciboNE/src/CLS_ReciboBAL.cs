@@ -266,20 +266,20 @@ namespace LORVAVEX.MINETRA.Satelites.ReciboNETCore.BusinessLayer
                             oGMaestraInfo.Cancelado = true;
                             oGMaestraInfo.Informacion = "Cancelado";
                             oGMaestraBAL.Save(oGMaestraInfo, null, null, sConnectionString);
-                            global::LORVAVEX.MINETRA.Satelites.Facturak.Business.CLS_BitacoraBAL.PushBitacora("Canceladas", string.Format("{0}{1}.xml", oGMaestraInfo.Serie, oGMaestraInfo.Folio), "", 0, "Válido", oGMaestraInfo.Origen, "");
+                            global::LORVAVEX.MINETRA.Satelites.Facturak.Business.CLS_BitacoraBAL.PushBitacora("Canceladas", string.Format("{0}{1}.xml", oGMaestraInfo.Serie, oGMaestraInfo.Folio), "", 0, "Cancelada OK", oGMaestraInfo.Origen, "");
                         }
                         else
                         {
                             oGMaestraInfo.Cancelado = false;
                             oGMaestraInfo.Informacion = "Documento Valido.";
                             oGMaestraBAL.Save(oGMaestraInfo, null, null, sConnectionString);
-                            global::LORVAVEX.MINETRA.Satelites.Facturak.Business.CLS_BitacoraBAL.PushBitacora("Envío a Guardata", string.Format("{0}{1}.xml", oGMaestraInfo.Serie, oGMaestraInfo.Folio), "", 0, "Cancelada OK", oGMaestraInfo.Origen, "");
+                            global::LORVAVEX.MINETRA.Satelites.Facturak.Business.CLS_BitacoraBAL.PushBitacora("Envío a Guardata", string.Format("{0}{1}.xml", oGMaestraInfo.Serie, oGMaestraInfo.Folio), "", 0, "Válido", oGMaestraInfo.Origen, "");
                         }
                     }
                     else if (ComprobanteInfo.isCancelledSAT)
-                        oInterface2Guardata.StartCancelacion(ComprobanteInfo.UUID, sConnectionString, SplashScreenManager1(), "Proveedores", ref iRows);
+                        oInterface2Guardata.StartCancelacion(ComprobanteInfo.UUID, sConnectionString, SplashScreenManager1(), "Clientes", ref iRows);
                     else
-                        oInterface2Guardata.StartImportation(ComprobanteInfo.UUID, sConnectionString, SplashScreenManager1(), "Proveedores", ref iRows);
+                        oInterface2Guardata.StartImportation(ComprobanteInfo.UUID, sConnectionString, SplashScreenManager1(), "Clientes", ref iRows);
                 }
                 catch (Exception ex)
                 {

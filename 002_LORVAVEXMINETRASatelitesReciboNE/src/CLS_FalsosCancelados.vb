@@ -39,6 +39,10 @@ Public Class CLS_FalsosCancelados
                 MessageBox.Show("Mes incorrecto", "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Return
             End If
+            If yearsConfigured.Count = 0 Then
+                MessageBox.Show("No existen books de comprobantes de años mayores a 2017", "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
+                Return
+            End If
             ' Year 0 means every year. The upper bound is the last entry returned by
             ' GetYearsConfigured.
             If (year <> 0 AndAlso year < 2018) OrElse year > CInt(yearsConfigured(yearsConfigured.Count - 1)) Then
@@ -320,7 +324,7 @@ Public Class CLS_FalsosCancelados
         End Try
     End Sub
     Private Function GetYearsConfigured() As ArrayList
-        Dim years As ArrayList = Nothing
+        Dim years As New ArrayList
         Try
             Dim strSqlYear As New StringBuilder()
             strSqlYear.AppendLine("DECLARE @AllYears TABLE([year] INT)")
@@ -332,9 +336,8 @@ Public Class CLS_FalsosCancelados
             strSqlYear.AppendLine("WHERE des_bloq LIKE 'eFact_Cfds%' AND estatus = 'A' AND des_bloq <> 'eFact_Cfds'")
             strSqlYear.AppendLine("SELECT * FROM @AllYears WHERE [year] > 2017")
             Dim dtYears As DataTable = SqlHelper.ExecuteDatatable(strSqlYear.ToString, CONFIG.SystemConnectionString)
-            ' Returns Nothing, not an empty list, when no year above 2017 is found.
+            ' Returns an empty list when no year above 2017 is found.
             If dtYears IsNot Nothing AndAlso dtYears.Rows.Count > 0 Then
-                years = New ArrayList
                 For Each item As DataRow In dtYears.Rows
                     years.Add(item.Item("year"))
                 Next
@@ -396,6 +399,7 @@ Public Class CLS_FalsosCancelados
             splash.SetWaitFormDescription("Verificando book de comprobantes recibidos")
             bookName = String.Format("{0}", "eFact_ReceivedCFD")
             total = comprobanteDao.CheckFields(bookName)
+            yearsConfigured = GetYearsConfigured()
             For Each year As String In yearsConfigured
                 For counter As Integer = 1 To 12
                     monthInString = IIf(counter < 10, "0" & counter.ToString, counter.ToString)

@@ -183,4 +183,27 @@ Public Class CoreTests
         Assert.Equal({"MESSAGE", "ERROR"}, Steps.Select(Function(e) e.Response.StepCustom))
         Assert.Contains(LORVAVEX.MINETRA.CoreFoundation.Chk_Net.BusinessLayer.CLS_LicenseServiceProxy.NotAvailable, Steps(1).Response.MssgError)
     End Sub
+
+    ''' <summary>
+    ''' A receipt whose status the screen updates (xRNC140010) and that Guardata doesn't hold yet is
+    ''' sent there as an issued CFDI, as the automatic sending does.
+    ''' </summary>
+    <Fact>
+    Public Sub ActualizaEnGuardata_SendsAReceiptNotInGuardataUnderClientes()
+        Dim ProjectsSys As String = Path.Combine(Environment.CurrentDirectory, "Projects.sys")
+        Dim Local As New Npgsql.NpgsqlConnectionStringBuilder(LORVAVEX.PROCNASA.GLOBAL.CONFIG.SystemConnectionString)
+        File.WriteAllText(ProjectsSys, String.Format("63|Guardata|S1|O1|{0}|{1}|{2}|{3}", Local.Host, Local.Username, Local.Password, Local.Database))
+        Dim Config = Sub(Project As Integer) LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteNonQuery("update efact_generalconfig set IdGuardataProject = " & Project & ", IsAutomaticSending2Guardata = " & Math.Sign(Project), Local.ConnectionString)
+        ScreensTests.Issuer("eFact_GeneralConfig", "RegimenFiscal", "601")
+        Config(63)
+        Try
+            Dim Recibo = AddRecibo(2086, 1, "1", 100D, 10D)
+            Dim Info = New CLS_ComprobanteBAL().GetComprobante(New LORVAVEX.MINETRA.Satelites.Facturak.CLS_ComprobanteInfo With {.Id = Recibo(0), .ComprobanteBookId = Recibo(1)})
+            Assert.Empty(ShownDialogs.Run(Sub() Call New CLS_ReciboBAL().ActualizaEnGuardata(Info)))
+            Assert.Equal("Clientes", LORVAVEX.PROCNASA.DataAccess.SqlHelper.ExecuteScalar("select origen from gmaestra where uuid = '" & Info.UUID & "'", Local.ConnectionString))
+        Finally
+            Config(0)
+            File.Delete(ProjectsSys)
+        End Try
+    End Sub
 End Class

@@ -49,4 +49,10 @@ Public Class FalsosCanceladosTests
         Run()
         Assert.Equal("Vigente en el sistema pero Cancelado en el SAT", Falsos(Falso.UUID).Rows.Cast(Of DataRow)().Single()("Mensaje"))
     End Sub
+
+    <Fact>
+    Public Sub CheckFieldsAllYears_OnAFreshInstance_ChecksTheMonthlyBooksWithoutError()
+        CoreTests.AddRecibo(2085, 12, "1", 100D, 10D)
+        Assert.Empty(ShownDialogs.Run(Sub() Call New LORVAVEX.MINETRA.Satelites.ReciboNET.CLS_FalsosCancelados().CheckFieldsAllYears()))
+    End Sub
 End Class

@@ -67,11 +67,14 @@ Public Class InstallTests
             ' The ribbon's Reportes group links the menu options by caption.
             Assert.Equal(5, CInt(SqlHelper.ExecuteScalar("select count(*) from estuder_ribbon r join estuder_ribbon g on g.id = r.parentid where g.descripcion = 'Reportes' and r.itemtype = 2 and r.menuoptionid > 0", CONFIG.SystemConnectionString)))
             Assert.NotNull(New CLS_ReportBAL().GetReport("ReciboNomina"))
+            ' An old receipt without version or payroll type keeps its key: the next run only cuts its suffix.
+            SqlHelper.ExecuteNonQuery("insert into erecibos (clavenomina) values ('Q1-OLD')", CONFIG.SystemConnectionString)
             Dim First As String = Snapshot()
 
             Messages = String.Join(vbLf, RunCHK())
             Assert.True(Messages = "Proceso terminado.", Messages)
             Assert.Equal(First, Snapshot())
+            Assert.Equal("Q1-", SqlHelper.ExecuteScalar("select clavenomina from erecibos", CONFIG.SystemConnectionString))
         Finally
             CONFIG.SystemConnectionString = Main
             SqlHelper.ExecuteNonQuery("drop database " & Fresh.Database & " with (force)", Main)

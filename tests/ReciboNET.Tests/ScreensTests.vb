@@ -11,7 +11,7 @@ Public Class ScreensTests
         Issuer("eFact_GeneralConfig", "RegimenFiscal", "601")
     End Sub
 
-    Private Shared Sub Issuer(ByVal Book As String, ParamArray FieldsAndValues() As String)
+    Friend Shared Sub Issuer(ByVal Book As String, ParamArray FieldsAndValues() As String)
         Dim Document As New LORVAVEX.MINETRA.CoreFoundation.eBook.BusinessLayer.CLS_BookDataset(Book)
         If Document.HeaderTable.Rows.Count > 0 Then Return
         Dim Row = Document.HeaderTable.NewRow()

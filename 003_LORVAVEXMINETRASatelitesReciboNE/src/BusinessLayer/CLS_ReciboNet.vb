@@ -52,8 +52,8 @@ Namespace BusinessLayer
             Try
                 sqlCn.StartConnectionsAndTransactions()
                 ' Every public property of the connection object must be non-null. Otherwise no
-                ' setup step runs, nothing is committed or rolled back, and the function falls
-                ' through and returns 0 instead of 1.
+                ' setup step runs, the connections are rolled back and closed, and the function
+                ' returns 0 instead of 1.
                 If sqlCn.GetType().GetProperties().All(Function(p) p.GetValue(sqlCn) IsNot Nothing) Then
                     'Seteamos el Objeto de conexion que seraq utilizado
                     'cuando este bien configurado
@@ -131,6 +131,8 @@ Namespace BusinessLayer
                     ' in any of them rolls back the database work instead.
                     sqlCn.CloseWithCommit()
                     Return 1
+                Else
+                    sqlCn.CloseWithRollBack()
                 End If
             Catch ex As Exception
                 ' Rollback depends on the shared SqlHelper.CHKConnections being set, not on
@@ -987,11 +989,10 @@ Namespace BusinessLayer
                     ' concept with its spaces removed, giving 'Q1-PagoExtra', and sets Version to
                     ' '2'. The cut must run first, because the second statement moves the row out
                     ' of the version filter. Without the cut, a key that already carries a suffix
-                    ' would get a second one. If ConceptoPago is NULL, the concatenation yields
-                    ' NULL under SQL Server's default null-concatenation setting.
+                    ' would get a second one. A NULL ConceptoPago counts as empty, giving 'Q1-'.
                     strSQL = "update erecibos set clavenomina = case when CHARINDEX ('-',clavenomina) > 0 then substring(clavenomina,0,CHARINDEX ('-',clavenomina)) else clavenomina end where( ISNULL([version],0) < '1'  );" &
                                     vbCrLf &
-                                    "update erecibos set clavenomina = clavenomina + '-' + replace(ConceptoPago,' ', ''), [Version] = '2' where ISNULL([version],0) < '1'  ;"
+                                    "update erecibos set clavenomina = clavenomina + '-' + replace(coalesce(ConceptoPago,''),' ', ''), [Version] = '2' where ISNULL([version],0) < '1'  ;"
                     ' Both updates run as one batch, and the returned value is not read.
                     SqlHelper.ExecuteScalar(strSQL, CONFIG.SystemConnectionString, 600)
                 End If
