@@ -111,6 +111,7 @@ Namespace Classes
                     Case "AAR"
                         Dim frm As xRNC220010 = New xRNC220010()
                         frm.ShowDialog()
+                        frm.Dispose()
                     Case "AA"
                         ' When e is Nothing, the called screens skip the URLDOC lookup and open
                         ' without a documentation link.
@@ -118,6 +119,7 @@ Namespace Classes
                     Case "AALA"
                         Dim frmFacturas As xFEC790010 = New xFEC790010() With {.IsReciboNET = True}
                         frmFacturas.ShowDialog()
+                        frmFacturas.Dispose()
                     Case "AAK2"
                         PerformMenuGeneralRECIBONETConfigClick(Nothing)
                     Case "AC" 'SUCURSALES
@@ -513,6 +515,7 @@ Namespace Classes
                 frm.Show()
             Else
                 frm.ShowDialog()
+                frm.Dispose()
             End If
         End Sub
 
@@ -525,7 +528,7 @@ Namespace Classes
                     frm.ShowDialog()
                 End Using
             Catch ex As Exception
-
+                MessageBox.Show("PerformParamReciboNet: " & ex.Message)
             End Try
 
         End Sub
@@ -587,10 +590,8 @@ Namespace Classes
                 End If
 
             Catch ex As Exception
-
+                Throw
             End Try
-            ' When writing or reading the file fails, the exception is dropped and the empty
-            ' DataTable created at the top is returned.
             Return DT
         End Function
 

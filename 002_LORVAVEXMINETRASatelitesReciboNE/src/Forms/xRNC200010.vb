@@ -27,6 +27,7 @@ Public Class xRNC200010
 			Splash = New PROCNASA.Controls.CTRL_LoadingSplash(Me, PROCNASA.Controls.CTRL_LoadingSplash.eLoadingType.Windows, DevExpress.Utils.HorzAlignment.Default)
 			Me.LoadAnios()
 		Catch ex As Exception
+			MessageBox.Show(ex.Message, "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
 		End Try
 	End Sub
 

@@ -50,10 +50,10 @@ Public Class xRNC210010
 
             Splash = New PROCNASA.Controls.CTRL_LoadingSplash(Me, PROCNASA.Controls.CTRL_LoadingSplash.eLoadingType.Default, DevExpress.Utils.HorzAlignment.Default)
 
-            ' A failure in LoadAnios is dropped by the empty Catch, which leaves the year list
-            ' empty.
+            ' A failure in LoadAnios leaves the year list empty; the Catch tells the user why.
             LoadAnios()
         Catch ex As Exception
+            MessageBox.Show(ex.Message, "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
     End Sub
 
@@ -108,8 +108,8 @@ Public Class xRNC210010
             Dim objBAL As New BusinessLayer.CLS_ComprobanteRecibo_BAL
             objBAL.CallBack = CallBack
 
-            ' CInt fails when the combo is empty or not numeric. The exception ends in the empty
-            ' Catch and no search starts.
+            ' CInt fails when the combo is empty or not numeric. The Catch shows the error and no
+            ' search starts.
             Dim nYear As Integer = CInt(ComboBoxEditPeriodos.Text)
 
             ' Both values are read here on the UI thread, so the lambda only captures plain values
@@ -119,6 +119,7 @@ Public Class xRNC210010
             Me.CallBack.RunMethod(thGetCon)
 
         Catch ex As Exception
+            MessageBox.Show(ex.Message, "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
     End Sub
 

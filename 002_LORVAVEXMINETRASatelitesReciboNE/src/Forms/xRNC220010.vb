@@ -182,6 +182,7 @@ Public Class xRNC220010
             ' check below catches that.
             _Folder.ShowDialog()
             Dim _Ruta As String = _Folder.SelectedPath
+            _Folder.Dispose()
             If _Ruta = "" Then
                 MessageBox.Show("No selecciono ningun directorio para guardar la información, favor de verificar")
                 BarButtonItemPDF.Enabled = True
@@ -193,7 +194,8 @@ Public Class xRNC220010
             ComprobanteBLL.GetRecibosLotes(CallBack, _Ruta, ComboBoxEditYear.Text, xmlMeses, xmlTrabajador)
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            BarButtonItemPDF.Enabled = True
         End Try
     End Sub
 
@@ -267,6 +269,7 @@ Public Class xRNC220010
             Dim _Folder As New System.Windows.Forms.FolderBrowserDialog
             _Folder.ShowDialog()
             Dim _Ruta As String = _Folder.SelectedPath
+            _Folder.Dispose()
             If _Ruta = "" Then
                 MessageBox.Show("No selecciono ningun directorio para guardar la información, favor de verificar")
                 BarButtonItemExportarXML.Enabled = True
@@ -278,7 +281,8 @@ Public Class xRNC220010
             BarButtonItemExportarXML.Enabled = True
 
         Catch ex As Exception
-
+            MessageBox.Show(ex.Message, "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
+            BarButtonItemExportarXML.Enabled = True
         End Try
     End Sub
 End Class
