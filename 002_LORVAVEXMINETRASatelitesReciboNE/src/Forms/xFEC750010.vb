@@ -44,23 +44,25 @@ Public Class xFEC750010
             _xml.Save(_fileName)
 
             Me.webXmlBrowse.Navigate(_fileName)
-
-            ' A failed delete is ignored so the viewer still opens.
-            Try
-                File.Delete(_fileName)
-            Catch ex As Exception
-            End Try
         Catch ex As Exception
             MessageBox.Show(ex.Message & "")
         End Try
     End Sub
 
+    Private Sub xFEC750010_FormClosed(sender As Object, e As FormClosedEventArgs) Handles Me.FormClosed
+        ' The browser loads the file while the viewer is open, so it is deleted only when the
+        ' viewer closes. A failed delete is ignored.
+        Try
+            File.Delete(_fileName)
+        Catch ex As Exception
+        End Try
+    End Sub
+
     Sub ViewXML(ByVal xmlString As String)
         Try
-            InitializeComponent()
             _xml = New XmlDocument
             ' This relies on TempDirectory having been set by the Load handler.
-            _xml.LoadXml(m_ComprobanteInfo.CFDXML.Trim)
+            _xml.LoadXml(xmlString.Trim)
             _fileName = Path.GetRandomFileName
             _fileName = Path.Combine(MOD_General.gSystemConfig.TempDirectory, _fileName)
             _xml.Save(_fileName)
@@ -87,7 +89,7 @@ Public Class xFEC750010
                 CLS_FileAccess.WriteFile(sfd.FileName, New UTF8Encoding().GetBytes(m_ComprobanteInfo.CFDXML.Trim))
                 MessageBox.Show("Archivo XML guardado correctamente.", "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End If
-            sfd = Nothing
+            sfd.Dispose()
         Catch ex As Exception
             MessageBox.Show(String.Format("bbtnGuardar_ItemClick: {0}", ex.Message))
         End Try

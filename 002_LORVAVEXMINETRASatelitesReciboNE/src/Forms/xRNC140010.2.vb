@@ -276,6 +276,7 @@ Partial Public Class xRNC140010
                     ' empty, so the check below handles it.
                     carpeta.ShowDialog()
                     Dim path As String = carpeta.SelectedPath
+                    carpeta.Dispose()
 
                     If path = "" Then
                         MessageBox.Show("No selecciono ningun directorio para guardar la información, favor de verificar")
@@ -372,6 +373,7 @@ Partial Public Class xRNC140010
                     Dim carpeta As New FolderBrowserDialog
                     carpeta.ShowDialog()
                     Dim path As String = carpeta.SelectedPath
+                    carpeta.Dispose()
                     If path = "" Then
                         MessageBox.Show("No selecciono ningun directorio para guardar la información, favor de verificar")
                         Exit Sub

@@ -154,8 +154,9 @@ Namespace Forms
                             crReport.PrintOptions.PrinterName = Dialogo.PrinterSettings.PrinterName
 
                             'Impresión del reporte 
+                            Try
                             crReport.PrintToPrinter(CInt(NoCopias), False, 0, 0)
-
+                            Finally
                             crReport.Close()
                             crReport.Dispose()
 
@@ -169,6 +170,7 @@ Namespace Forms
                                     'Swallow the exception.
                                 End Try
                             Next
+                            End Try
 
                             MessageBox.Show("Archivo(s) PDF impresos correctamente.", "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
                         Else
@@ -309,7 +311,7 @@ Namespace Forms
                 CallBack.RunMethod(th)
 
             Catch ex As Exception
-
+                MessageBox.Show(ex.Message, "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
             End Try
         End Sub
 
@@ -522,7 +524,7 @@ Namespace Forms
 
                 Dim QRBusiness = New Facturak.BusinessLayer.CLS_QRCodeBAL() With {.ConnectionString = PROCNASA.[GLOBAL].CONFIG.SystemConnectionString}
                 ' The QR code must exist before the report is loaded and printed. It is deleted
-                ' only after printing succeeds.
+                ' once printing ends, whether it succeeds or not.
                 Dim QRCodePath As String = QRBusiness.BuildAndInsertQRCode(ComprobanteInfo)
 
                 Dim crReport As ReportDocument = WinForms.eBook.CLS_Report.LoadRPT(strCrystalReportPath, ht, PROCNASA.[GLOBAL].CONFIG.SystemConnectionString)
@@ -537,14 +539,16 @@ Namespace Forms
                 crReport.PrintOptions.PrinterName = NombreImpresora
 
                 'Impresión del reporte 
+                Try
                 crReport.PrintToPrinter(NoCopias, False, 0, 0)
-
+                Finally
                 crReport.Close()
                 crReport.Dispose()
 
                 QRBusiness.DeleteQRCode(ComprobanteInfo)
+                End Try
             Catch ex As Exception
-                Throw New Exception
+                Throw New Exception(ex.Message, ex)
             End Try
         End Sub
 

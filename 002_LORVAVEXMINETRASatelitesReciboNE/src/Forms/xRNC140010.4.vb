@@ -64,8 +64,9 @@ Namespace Forms
                     RPT0.ExportOptions.ExportFormatType = CrystalDecisions.Shared.ExportFormatType.PortableDocFormat
                     RPT0.ExportOptions.DestinationOptions = crFileTypeOption
 
+                    Try
                     RPT0.Export()
-
+                    Finally
                     crFileTypeOption = Nothing
 
                     ' The report is closed and disposed before the QR is deleted.
@@ -79,13 +80,13 @@ Namespace Forms
                     Catch ex As Exception
                         'No es necesario informar, porque SE BORRRA AUTOMATICAMENTE
                     End Try
+                    End Try
 
 
                 End If
             Catch ex As Exception
-                ' Any failure during export reaches the caller as a new exception without a
-                ' message, so callers cannot tell a missing report from a failed export.
-                Throw New Exception()
+                ' Any failure during export reaches the caller with its message and cause.
+                Throw New Exception(ex.Message, ex)
             End Try
         End Sub
 
@@ -354,6 +355,10 @@ Namespace Forms
                     splashScreenManager.ShowWaitForm()
                     splashScreenManager.SetWaitFormCaption("Procesando cancelación")
 
+                    Me.XtraProgressControl1.Visible = True
+                    Me.XtraProgressControl1.BringToFront()
+                    Me.XtraProgressControl1.Reset()
+                    Me.XtraProgressControl1.MaxValue = Me.TempGridCheckMarksSelection.SelectedCount
                     ' An exception from CancelaComprobante ends the loop; receipts already
                     ' cancelled stay cancelled and the remaining ones are not processed.
                     For i = 0 To Me.TempGridCheckMarksSelection.SelectedCount - 1
@@ -366,19 +371,15 @@ Namespace Forms
                         ComprobanteInfo.ComprobanteBookId = ComprobanteBookId
                         ComprobanteInfo = _BAL.GetComprobante(ComprobanteInfo)
 
-                        Me.XtraProgressControl1.Visible = True
-                        Me.XtraProgressControl1.BringToFront()
-                        Me.XtraProgressControl1.Reset()
-                        Me.XtraProgressControl1.MaxValue = Me.TempGridCheckMarksSelection.SelectedCount
                         ' For the second of five receipts this reads "Comprobante 2 de 5.".
                         splashScreenManager.SetWaitFormDescription(String.Format("Comprobante {0} de {1}.", (i + 1), Me.TempGridCheckMarksSelection.SelectedCount))
                         Application.DoEvents()
 
                         ' Receipts already marked cancelled are sent again only when their version
-                        ' is 3.2 or 3.3; other cancelled receipts are skipped without a message.
+                        ' is 3.2, 3.3 or 4.0; other cancelled receipts are skipped without a message.
                         If ComprobanteInfo.IsCancelled Then
                             '3.2 no se irá al PAC debido a que se canceló directamente en el SAT
-                            If ComprobanteInfo.Version = "3.2" OrElse ComprobanteInfo.Version = "3.3" Then
+                            If ComprobanteInfo.Version = "3.2" OrElse ComprobanteInfo.Version = "3.3" OrElse ComprobanteInfo.Version = "4.0" Then
                                 If Me.CancelaComprobante(ComprobanteInfo, cancellationMotive, substitutionUUID) > 0 Then
 
                                     intTotalComprobantesCanceladosEnSAT += 1
@@ -473,9 +474,9 @@ Namespace Forms
                     ComprobanteInfo.ComprobanteBookId = ComprobanteBookId
                     ComprobanteInfo = BAL.GetComprobante(ComprobanteInfo)
 
-                    ' Only 3.2 and 3.3 receipts are sent for cancellation; every other version
+                    ' Only 3.2, 3.3 and 4.0 receipts are sent for cancellation; every other version
                     ' gets the message that no PAC call is needed.
-                    If ComprobanteInfo.Version = "3.2" Or ComprobanteInfo.Version = "3.3" Then
+                    If ComprobanteInfo.Version = "3.2" Or ComprobanteInfo.Version = "3.3" Or ComprobanteInfo.Version = "4.0" Then
                         ' A result of 0 leaves the row's result columns untouched.
                         If Me.CancelaComprobante(ComprobanteInfo, cancellationMotive, substitutionUUID) > 0 Then
                             TryCast(TempGridCheckMarksSelection.GetSelectedRow(i), System.Data.DataRowView).Item("ResultMessage") = "Comprobante CFDI, Serie: " & ComprobanteInfo.FolioSeries & " Folio: " & ComprobanteInfo.FolioNumber & "  Cancelado correctamente en el SAT"

@@ -157,6 +157,7 @@ Partial Public Class xRNC140010
             Dim cant As Integer = 0
             Dim cantrows = TempGridCheckMarksSelection.SelectedCount
             If cantrows = 0 Then
+                Splash.Hide()
                 MessageBox.Show("No se ha seleccionado ninguna Factura para recargar.")
                 Exit Sub
             End If
@@ -179,7 +180,8 @@ Partial Public Class xRNC140010
                 _comprecibobal.ReloadedDataXML(dtcomp)
             End If
         Catch ex As Exception
-            Throw New Exception(ex.Message)
+            If Splash IsNot Nothing Then Splash.Hide()
+            MessageBox.Show(ex.Message, "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
         End Try
     End Sub
 
@@ -321,6 +323,9 @@ Partial Public Class xRNC140010
              NoEncontrados.ToString & " " & "comprobantes NO encontrados en el SAT." & vbCrLf,
              "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
         Catch ex As Exception
+            If SplashScreenManager1.IsSplashFormVisible Then
+                SplashScreenManager1.CloseWaitForm()
+            End If
             ' The method name is prefixed so the log written by the caller shows where the error
             ' came from.
             Throw New Exception($"ValidateEstatusOnSAT: {ex.Message}")
