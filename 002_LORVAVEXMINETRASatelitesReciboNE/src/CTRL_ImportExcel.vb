@@ -23,7 +23,7 @@ Public Class CTRL_ImportExcel
     Public Function GetExcelFile(ByRef BookDataSet As CLS_BookDataset, Version As String) As String
         Try
 
-            Dim dialog_1 As New OpenFileDialog()
+            Using dialog_1 As New OpenFileDialog()
             dialog_1.InitialDirectory = "c:\"
             dialog_1.Filter = "Excel Files (*.xls)|*.xls|Excel Files  (*.xlsx)|*.xlsx"
             dialog_1.FilterIndex = 1
@@ -84,6 +84,7 @@ Public Class CTRL_ImportExcel
                     Return dialog_1.FileName
                 End If
             End If
+            End Using
 
             Return Nothing
         Catch ex As Exception

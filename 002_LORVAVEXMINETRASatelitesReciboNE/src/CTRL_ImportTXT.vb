@@ -87,8 +87,8 @@ Public Class CTRL_ImportTXT
                     .Append("FE|Serie|Sucursal|Moneda|TipodeCambio|NoControl|MetodoPago|CondicionPago|FormaPago|RFC|RazonSocial|Calle|NoExterior|NoInterior|Referencia|Colonia|Localidad|Municipio|Estado|Pais|CodigoPostal|Email|Subtotal|IVAImporte|Total" & vbNewLine)
                     .Append("FD|ConceptoPago" & vbNewLine)
                     .Append("GR|TipoNomina|FechaPago|FechaInicialPago|FechaFinalPago|NumDiasPagados" & vbNewLine)
-                    .Append("EM|Curp|RegistroPatronal|RfcPatronOrigen|OrigenRecurso|MontoRecursoPropio" & vbNewLine & " ")
-                    .Append("RE|Curp|NumSeguridadSocial|FechaInicioRelLaboral|Antigüedad|TipoContrato|Sindicalizado|TipoJornada|TipoRegimenn|NumEmpleado|Departamento|Puesto|RiesgoPuesto|PeriodicidadPago|Banco|CuentaBancaria|SalarioBaseCotApor|SalarioDiarioIntegrado|ClaveEntFed|SubContratacionRfcLabora|SubContratacionPorcentajeTiempo" & vbNewLine)
+                    .Append("EM|Curp|RegistroPatronal|RfcPatronOrigen|OrigenRecurso|MontoRecursoPropio" & vbNewLine)
+                    .Append("RE|Curp|NumSeguridadSocial|FechaInicioRelLaboral|Antigüedad|TipoContrato|Sindicalizado|TipoJornada|TipoRegimen|NumEmpleado|Departamento|Puesto|RiesgoPuesto|PeriodicidadPago|Banco|CuentaBancaria|SalarioBaseCotApor|SalarioDiarioIntegrado|ClaveEntFed|SubContratacionRfcLabora|SubContratacionPorcentajeTiempo" & vbNewLine)
                     .Append("DP|TipoPercepción|Clave|Concepto|ImporteGravado|ImporteExento|AccionValorMercado|AccionPrecioAlOtorgarse" & vbNewLine)
                     .Append("DH|TipoPercepción|Clave|Concepto|ImporteGravado|ImporteExento|AccionValorMercado|AccionPrecioAlOtorgarse|HorasExtrasDias|TipoHorasExtras|HorasExtras|HorasExtrasImportePagado" & vbNewLine)
                     .Append("DJ|TotalUnaExhibicion|TotalParcialidad|MontoDiario|IngresoAcumulable|IngresoNoAcumulable" & vbNewLine)
@@ -102,15 +102,15 @@ Public Class CTRL_ImportTXT
                 With [Structure]
                     .Append("--------------------------------------------FORMATO ESTANDAR-------------------------------------------------------------" & vbNewLine)
                     .Append("FE|Serie|Sucursal|Moneda|TipodeCambio|NoControl|MetodoPago|CondicionPago|FormaPago|RFC|Raz" + _
-                            " onSocial|Calle|NoExterior|NoInterior|Referencia|Colonia|Localidad|" + vbNewLine)
+                            "onSocial|Calle|NoExterior|NoInterior|Referencia|Colonia|Localidad|" + vbNewLine)
                     .Append("Municipio|Estado|Pais|CodigoPost" + _
-                            " al|Email|Subtotal|IVAImporte|Total" + vbNewLine)
+                            "al|Email|Subtotal|IVAImporte|Total" + vbNewLine)
                     .Append("FD|ConceptoPago" & vbNewLine)
                     .Append("GT|RegistroPatronal|NumEmpleado|CURP|TipoRegimen|NumSeguridadSocial|FechaPago|FechaInicial" + _
-                            " ago|FechaFinalPago|NumDiasPagados|Departamento|CLABE|Banco|" + vbNewLine)
+                            "Pago|FechaFinalPago|NumDiasPagados|Departamento|CLABE|Banco|" + vbNewLine)
                     .Append("FechaInicioRelLaboral|Antigüedad" + _
-                            " |Puesto|TipoContrato|TipoJornada|PeriodicidadPago|SalarioBaseCotApor|RiesgoPuesto|SalarioDiar" + _
-                            "ioIntegrado" + vbNewLine + " ")
+                            "|Puesto|TipoContrato|TipoJornada|PeriodicidadPago|SalarioBaseCotApor|RiesgoPuesto|SalarioDiar" + _
+                            "ioIntegrado" + vbNewLine)
                     .Append("DP|TipoPercepción|Clave|Concepto|ImporteGravado|ImporteExento" & vbNewLine)
                     .Append("DD|TipoDeducción|Clave|Concepto|ImporteGravado|ImporteExento" & vbNewLine)
                     .Append("DI|Dias|Tipo|Descuento" & vbNewLine)
@@ -145,7 +145,7 @@ Public Class CTRL_ImportTXT
                 InterfaceTxt.Save(BookDataSet)
             End If
         Catch ex As Exception
-            Throw New Exception
+            Throw New Exception(ex.Message, ex)
         End Try
     End Sub
 

@@ -24,7 +24,7 @@ Public Class CTRL_ImportXml
     Public Function GetXmlFiles(ByRef BookDataSet As CLS_BookDataset, Version As String) As String
         Try
 
-            Dim dialog_1 As New OpenFileDialog()
+            Using dialog_1 As New OpenFileDialog()
             dialog_1.InitialDirectory = "c:\"
             dialog_1.Filter = "Excel Files (*.xml)|*.xml"
             dialog_1.FilterIndex = 2
@@ -77,6 +77,7 @@ Public Class CTRL_ImportXml
                     Return String.Format("{0} archivos (xml) seleccionados. ({1})", dialog_1.FileNames.Length, DateTime.Now.ToString("yyyyMMdd"))
                 End If
             End If
+            End Using
 
             Return Nothing
         Catch ex As Exception

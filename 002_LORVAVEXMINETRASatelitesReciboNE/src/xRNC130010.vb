@@ -92,7 +92,7 @@ Public Class xRNC130010
             ' ConfigurationIsValid throws with its own message instead of returning False, so an
             ' invalid form ends in the catch below.
             If ConfigurationIsValid() Then
-                ' With no dataset or no header row, nothing is saved and the form stays open.
+                ' With no dataset or no header row, nothing is saved, the form stays open and says so.
                 If Me.Bookdataset IsNot Nothing AndAlso Me.Bookdataset.HeaderTable.Rows.Count > 0 Then
                     ' Header row 0 carries the IdBitacora that links this batch to its log entry.
                     If Not IsDBNull(Me.m_Bookdataset.HeaderTable.Rows(0)("IdBitacora")) Then
@@ -133,9 +133,9 @@ Public Class xRNC130010
                     Else
                         Throw New Exception("No tengo el id de la bitacora para guardar.")
                     End If
+                Else
+                    Throw New Exception("No hay datos para guardar.")
                 End If
-            Else
-                Throw New Exception("No hay datos para guardar.")
             End If
         Catch ex As Exception
             ' The exception may come before ShowWaitForm, so the wait form is closed only if it is
@@ -151,6 +151,7 @@ Public Class xRNC130010
     ''' </summary>
     Private Sub LayoutBarEditItem_EditValueChanged(sender As Object, e As EventArgs) Handles LayoutBarEditItem.EditValueChanged
         Me.Cursor = Cursors.WaitCursor
+        Try
         Dim configurationBussiness As New CLS_GeneralConfigBAL
         Dim configurationInfo As New CLS_GeneralConfigInfo
 
@@ -166,6 +167,9 @@ Public Class xRNC130010
         ' A file chosen for the previous layout is cleared, so it cannot be saved under the new
         ' one.
         Me.FileNameButtonEdit.Text = String.Empty
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Informacion", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        End Try
         Me.Cursor = Cursors.Default
     End Sub
 
@@ -174,10 +178,9 @@ Public Class xRNC130010
             SaveFileDialog1.Filter = "Archivo Excel (*.xls) |*.xls"
             SaveFileDialog1.FileName = "LayoutNomina.xls"
             SaveFileDialog1.Title = "Guara el archivo de excel"
-            SaveFileDialog1.ShowDialog()
             ' The success notice is thrown on purpose so the shared catch shows it in a message
             ' box.
-            If Not String.IsNullOrWhiteSpace(SaveFileDialog1.FileName) Then
+            If SaveFileDialog1.ShowDialog() = Windows.Forms.DialogResult.OK AndAlso Not String.IsNullOrWhiteSpace(SaveFileDialog1.FileName) Then
                 If CLS_FileAccess.WriteFile(SaveFileDialog1.FileName, My.Resources.LayoutRecibosNomina1_0_2) = True Then
                     Throw New Exception("Se descargo el archivo a la siguiente ruta: " & vbNewLine & SaveFileDialog1.FileName & " ")
                 End If
@@ -229,6 +232,7 @@ Public Class xRNC130010
         If oBookInfo.Id > 0 Then
             Dim xForm As Form = New WinForms.eBook.xEBC110014 With {.WindowState = System.Windows.Forms.FormWindowState.Normal, .StartPosition = FormStartPosition.CenterParent, .BookId = oBookInfo.Id, .OnlyOneDocument = True}
             xForm.ShowDialog()
+            xForm.Dispose()
         End If
 
         ' Reloading also re-reads the configuration, resets the layout combo and rebuilds the

@@ -88,8 +88,8 @@ Public Class xRNC130110
             ' ConfigurationIsValid either returns True or throws with a message for the user,
             ' which the Catch below shows.
             If ConfigurationIsValid() Then
-                ' With no dataset or no header rows, nothing is saved and the form stays open
-                ' without a message.
+                ' With no dataset or no header rows, nothing is saved, the form stays open and
+                ' says so.
                 If Bookdataset IsNot Nothing AndAlso Bookdataset.HeaderTable.Rows.Count > 0 Then
                     ' The log id comes from the first header row and is needed below to update the
                     ' log entry's description.
@@ -105,11 +105,11 @@ Public Class xRNC130110
                         Select Case m_InterfaceType
                             Case "Excel_1_0"
                                 Me.InterfaceExcel.Save(m_Bookdataset, Me.TipoNominaLookUpEdit.Text)
-                            Case "Excel_1_1"
+                            Case "Excel_1_1", "Excel_1_2"
                                 Me.InterfaceExcel.Save(m_Bookdataset, Me.TipoNominaLookUpEdit.Text)
                             Case "Texto_1_0"
                                 Me.InterfaceTxt.Save(m_Bookdataset, Me.TipoNominaLookUpEdit.Text)
-                            Case "Texto_1_1"
+                            Case "Texto_1_1", "Texto_1_2"
                                 Me.InterfaceTxt.Save(m_Bookdataset, Me.TipoNominaLookUpEdit.Text)
                             Case "Xml_3_2"
                                 Me.InterfaceXml.Save(m_Bookdataset, Me.TipoNominaLookUpEdit.Text)
@@ -127,9 +127,9 @@ Public Class xRNC130110
                     Else
                         Throw New Exception("No tengo el id de la bitacora para guardar.")
                     End If
+                Else
+                    Throw New Exception("No hay datos para guardar.")
                 End If
-            Else
-                Throw New Exception("No hay datos para guardar.")
             End If
         Catch ex As Exception
             ' Closes the wait form so it does not stay on screen after a failed save.
@@ -142,6 +142,7 @@ Public Class xRNC130110
 
     Private Sub LayoutBarEditItem_EditValueChanged(sender As Object, e As EventArgs) Handles LayoutBarEditItem.EditValueChanged
         Me.Cursor = Cursors.WaitCursor
+        Try
         Dim businesConfig As New ReciboNETCore.BusinessLayer.CLS_GeneralConfigBAL
         Dim entityitem As New ReciboNETCore.EntityLayer.CLS_GeneralConfigInfo
         entityitem = businesConfig.GetGeneralConfig()
@@ -154,6 +155,9 @@ Public Class xRNC130110
         GetActiveInterface()
         ' A file picked for the previous import type is cleared.
         FileNameButtonEdit.Text = String.Empty
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Informacion", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        End Try
         Me.Cursor = Cursors.Default
     End Sub
 #End Region
@@ -227,6 +231,7 @@ Public Class xRNC130110
                 .OnlyOneDocument = True
             End With
             NewItem.ShowDialog()
+            NewItem.Dispose()
             ' Reloads so a newly added payroll type shows in the list. This also reads the import
             ' type from the configuration again.
             LoadCombosInformation()

@@ -20,6 +20,9 @@ Public Class xRNC170010
                     DateEdit1.EditValue IsNot Nothing Then
                 ' Dates before 2014 do nothing and show no message.
                 If CDate(DateEdit1.EditValue).Year >= 2014 Then '2014 en adelante inicia recibonet
+                    ' Each run starts again from the Excel rows, so no receipt or duplicate row of an
+                    ' earlier run remains.
+                    LoadEspiritGridSource()
                     Dim DTReciboNet = (New ReciboNETCore.BusinessLayer.CLS_ReciboBAL()).GetRecibosGenerated(
                                             CDate(DateEdit1.EditValue).Day,
                                             CDate(DateEdit1.EditValue).Month,
@@ -84,6 +87,7 @@ Public Class xRNC170010
 
     Private Sub ButtonEdit1_ButtonClick(sender As Object, e As DevExpress.XtraEditors.Controls.ButtonPressedEventArgs) Handles ButtonEdit1.ButtonClick
         Cursor = Cursors.WaitCursor
+        Try
         Dim opf As New OpenFileDialog()
         opf.InitialDirectory = "c:\"
         opf.Filter = "Excel Files (*.xls)|*.xls"
@@ -110,6 +114,9 @@ Public Class xRNC170010
                 allowRowStyle = True
             End If
         End If
+        Catch ex As Exception
+            MessageBox.Show(ex.Message, "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
+        End Try
         Cursor = Cursors.Default
     End Sub
 

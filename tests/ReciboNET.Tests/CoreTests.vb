@@ -70,7 +70,7 @@ Public Class CoreTests
     ''' <summary>
     ''' Deletes the receipts of the year left by an earlier run.
     ''' </summary>
-    Private Shared Sub ClearYear(Anio As Integer)
+    Friend Shared Sub ClearYear(Anio As Integer)
         Dim Recibos As New CLS_BookDataset("eRecibos", $"FechaPago >= '{Anio}-01-01' and FechaPago < '{Anio + 1}-01-01'")
         For Each Recibo As DataRow In Recibos.HeaderTable.Rows
             Recibo.Delete()

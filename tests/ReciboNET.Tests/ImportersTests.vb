@@ -107,20 +107,24 @@ Public Class ImportersTests
         Assert.Equal("1", Rows.Rows(0)("NumEmpleado").ToString())
     End Sub
 
+    ''' <summary>
+    ''' Writes a stamped CFDI 3.2 payroll receipt of this employee, named by its UUID, and returns its path.
+    ''' </summary>
+    Friend Shared Function XmlReceipt(Folder As String, Number As String, Rfc As String) As String
+        Dim Uuid = Guid.NewGuid().ToString().ToUpper()
+        Dim FilePath = Path.Combine(Folder, Uuid & ".xml")
+        File.WriteAllText(FilePath, String.Format(
+            "<?xml version=""1.0"" encoding=""UTF-8""?><cfdi:Comprobante xmlns:cfdi=""http://www.sat.gob.mx/cfd/3"" xmlns:nomina=""http://www.sat.gob.mx/nomina"" xmlns:tfd=""http://www.sat.gob.mx/TimbreFiscalDigital"" version=""3.2"" serie=""N"" folio=""{0}"" subTotal=""1000"" total=""1000"" Moneda=""MXN"">" &
+            "<cfdi:Emisor rfc=""AAA010101AAA"" nombre=""Empresa""/><cfdi:Receptor rfc=""{1}"" nombre=""Juan Perez""/><cfdi:Conceptos><cfdi:Concepto cantidad=""1"" descripcion=""Pago de nomina"" valorUnitario=""1000"" importe=""1000""/></cfdi:Conceptos>" &
+            "<cfdi:Complemento><nomina:Nomina Version=""1.1"" NumEmpleado=""{0}"" CURP=""PEPJ800101HJCRRN01"" TipoRegimen=""2"" FechaPago=""2016-07-15"" FechaInicialPago=""2016-07-01"" FechaFinalPago=""2016-07-15"" NumDiasPagados=""15"" PeriodicidadPago=""Quincenal"">" &
+            "<nomina:Percepciones><nomina:Percepcion TipoPercepcion=""001"" Clave=""001"" Concepto=""Sueldo"" ImporteGravado=""1000"" ImporteExento=""0""/></nomina:Percepciones></nomina:Nomina>" &
+            "<tfd:TimbreFiscalDigital version=""1.0"" UUID=""{2}""/></cfdi:Complemento></cfdi:Comprobante>", Number, Rfc, Uuid))
+        Return FilePath
+    End Function
+
     <Fact>
     Public Sub Xml_StoresTheGoodStampedReceiptWithItsUuidAndText()
-        Dim Files As New List(Of String)
-        For Each Employee In {New With {.Number = "1", .Rfc = "PEPJ800101AB1"}, New With {.Number = "2", .Rfc = "RFC MAL"}}
-            Dim Uuid = Guid.NewGuid().ToString().ToUpper()
-            Dim FilePath = Path.Combine(Folder, Uuid & ".xml")
-            File.WriteAllText(FilePath, String.Format(
-                "<?xml version=""1.0"" encoding=""UTF-8""?><cfdi:Comprobante xmlns:cfdi=""http://www.sat.gob.mx/cfd/3"" xmlns:nomina=""http://www.sat.gob.mx/nomina"" xmlns:tfd=""http://www.sat.gob.mx/TimbreFiscalDigital"" version=""3.2"" serie=""N"" folio=""{0}"" subTotal=""1000"" total=""1000"" Moneda=""MXN"">" &
-                "<cfdi:Emisor rfc=""AAA010101AAA"" nombre=""Empresa""/><cfdi:Receptor rfc=""{1}"" nombre=""Juan Perez""/><cfdi:Conceptos><cfdi:Concepto cantidad=""1"" descripcion=""Pago de nomina"" valorUnitario=""1000"" importe=""1000""/></cfdi:Conceptos>" &
-                "<cfdi:Complemento><nomina:Nomina Version=""1.1"" NumEmpleado=""{0}"" CURP=""PEPJ800101HJCRRN01"" TipoRegimen=""2"" FechaPago=""2016-07-15"" FechaInicialPago=""2016-07-01"" FechaFinalPago=""2016-07-15"" NumDiasPagados=""15"" PeriodicidadPago=""Quincenal"">" &
-                "<nomina:Percepciones><nomina:Percepcion TipoPercepcion=""001"" Clave=""001"" Concepto=""Sueldo"" ImporteGravado=""1000"" ImporteExento=""0""/></nomina:Percepciones></nomina:Nomina>" &
-                "<tfd:TimbreFiscalDigital version=""1.0"" UUID=""{2}""/></cfdi:Complemento></cfdi:Comprobante>", Employee.Number, Employee.Rfc, Uuid))
-            Files.Add(FilePath)
-        Next
+        Dim Files As New List(Of String) From {XmlReceipt(Folder, "1", "PEPJ800101AB1"), XmlReceipt(Folder, "2", "RFC MAL")}
         Dim ds As CLS_BookDataset = Nothing
 
         Call New CLS_InterfaceXml().ImportDocument(Files.ToArray(), ds)
