@@ -47,6 +47,7 @@ Public Class CLS_Interface2Guardata
 
             For Each UUID As String In AllUUID
                 Dim ComprobanteObject As New Facturak.CLS_ComprobanteInfo
+                BitacoraObject = New CLS_BitacoraInfo
                 ' A new transaction per identifier, so a rollback only undoes that identifier's
                 ' work. The Finally block disposes it.
                 Dim SqlCommandWithTransaction As New CLS_SqlCommandWithTransaction(ConnectionString)
@@ -191,7 +192,7 @@ Public Class CLS_Interface2Guardata
                     End If
                 Catch ex As Exception
                     If SqlCommandWithTransaction IsNot Nothing Then SqlCommandWithTransaction.RollBackTransaction()
-                    Retorno.Add(UUID, ex.Message)
+                    Retorno(UUID) = ex.Message
 
                     ' A log entry with no event yet gets default values: IdgMaestra 0 and XML "0".
                     If BitacoraObject Is Nothing OrElse String.IsNullOrEmpty(BitacoraObject.Evento) Then

@@ -1,0 +1,71 @@
+Imports LORVAVEX.MINETRA.Satelites.Facturak
+Imports LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer
+Imports LORVAVEX.PROCNASA.DataAccess
+Imports LORVAVEX.PROCNASA.GLOBAL
+
+''' <summary>
+''' The cancelled receipts' preview (AAE, xRNC160010) and the Guardata sending
+''' (Classes.CLS_Interface2Guardata).
+''' </summary>
+<Collection("Windows")>
+Public Class FindsCanceladosTests
+    Implements IClassFixture(Of InstallFixture)
+
+    Public Sub New(Fixture As InstallFixture)
+    End Sub
+
+    Private Shared Function Stored(Recibo As Integer()) As CLS_ComprobanteInfo
+        Return New CLS_ComprobanteBAL().GetComprobante(New CLS_ComprobanteInfo With {.Id = Recibo(0), .ComprobanteBookId = Recibo(1)})
+    End Function
+
+    <Fact>
+    Public Sub Preview_OfReceiptsFromTwoBooks_GivesEachBookItsOwnIds()
+        ' Cancelled receipts of two months: each month's CFDIs are kept in a book of their own.
+        Dim Enero As Integer() = CoreTests.AddRecibo(2086, 1, "1", 1000D, 100D, Cancelado:=True)
+        Dim Febrero As Integer() = CoreTests.AddRecibo(2086, 2, "2", 500D, 50D, Cancelado:=True)
+        Assert.NotEqual(Enero(1), Febrero(1))
+
+        Dim Printed As New List(Of String)
+        Using Screen As New LORVAVEX.MINETRA.Satelites.ReciboNET.xRNC160010
+            Screen.Show()
+            Dim Member = Function(Name As String) GetType(LORVAVEX.MINETRA.Satelites.ReciboNET.xRNC160010).GetProperty(Name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen)
+            Dim View = CType(Member("GridView1"), DevExpress.XtraGrid.Views.Grid.GridView)
+            For Handle = 0 To View.RowCount - 1
+                Dim Row = CType(View.GetRow(Handle), DataRowView)
+                For Each Recibo In {Enero, Febrero}
+                    If CInt(Row("num_doc")) = Recibo(0) AndAlso CInt(Row("BookId")) = Recibo(1) Then View.SelectRow(Handle)
+                Next
+            Next
+            Assert.Equal(2, View.SelectedRowsCount)
+            ' Each report shown is the PDF the report stand-in wrote, listing its parameters.
+            Dim Shown = ShownDialogs.Run(Sub() CType(Member("ViewBarButtonItem"), DevExpress.XtraBars.BarButtonItem).PerformClick(),
+                                         Sub(Form) Printed.Add(IO.File.ReadAllText(IO.Path.Combine(Environment.CurrentDirectory, "eFactTMP", "RPT", "ReciboNomina.pdf"), Text.Encoding.GetEncoding("ISO-8859-1"))))
+            Assert.All(Shown, Sub(Form) Assert.IsAssignableFrom(Of Windows.Forms.Form)(Form))
+        End Using
+
+        Dim Runs = Printed.Select(Function(Pdf) Text.RegularExpressions.Regex.Match(Pdf, "@ComprobanteId = ([0-9,]*)\) '\n\(@ComprobanteBookId = ([0-9]*)\)")).
+                           Select(Function(Found) Found.Groups(1).Value & "|" & Found.Groups(2).Value).OrderBy(Function(Run) Run)
+        Assert.Equal({$"{Enero(0)}|{Enero(1)}", $"{Febrero(0)}|{Febrero(1)}"}.OrderBy(Function(Run) Run), Runs)
+    End Sub
+
+    <Fact>
+    Public Sub StartImportation_LogsAMissingInvoiceUnderItsOwnEntry_NotThePreviousIdentifiers()
+        Dim Sent As CLS_ComprobanteInfo = Stored(CoreTests.AddRecibo(2086, 3, "3", 900D, 90D))
+        Dim Missing As String = Guid.NewGuid().ToString()
+        Dim LastEntry = SqlHelper.ExecuteScalar("select coalesce(max(id), 0) from gbitacora", CONFIG.SystemConnectionString)
+
+        Dim Counter As Integer
+        Dim Failed As Hashtable
+        Using Splash As New DevExpress.XtraSplashScreen.SplashScreenManager(Nothing, Nothing, False, False)
+            Failed = New LORVAVEX.MINETRA.Satelites.ReciboNET.Classes.CLS_Interface2Guardata().StartImportation($"{Sent.UUID};{Missing}", CONFIG.SystemConnectionString, Splash, "Clientes", Counter)
+        End Using
+
+        Assert.Equal(1, Counter)
+        Assert.Equal({Missing}, Failed.Keys.Cast(Of String)())
+        Dim Entries = SqlHelper.ExecuteDatatable("select idgmaestra, filename, message from gbitacora where id > @id order by id", CONFIG.SystemConnectionString,
+                                                 New Dictionary(Of String, Object) From {{"@id", LastEntry}}).Rows.Cast(Of DataRow)().ToList()
+        Assert.Equal(2, Entries.Count)
+        Assert.True(CInt(Entries(0)("idgmaestra")) > 0)
+        Assert.Equal({"0", "", "No se ha podido obtener la información del comprobante."}, {Entries(1)("idgmaestra"), Entries(1)("filename"), Entries(1)("message")}.Select(Function(Value) Convert.ToString(Value)))
+    End Sub
+End Class
