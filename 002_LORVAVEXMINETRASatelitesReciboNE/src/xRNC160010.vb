@@ -193,7 +193,7 @@ Public Class xRNC160010
     End Sub
 
     ''' <summary>
-    ''' Prints every checked receipt together in a single ReciboNomina report.
+    ''' Prints the checked receipts in the ReciboNomina report, one report per book.
     ''' </summary>
     Private Sub PreviewInvoice()
         Try
@@ -205,7 +205,7 @@ Public Class xRNC160010
             End If
 
             Dim BookId As Integer
-            Dim Folios As String = String.Empty
+            Dim Folios As New Dictionary(Of Integer, String)
             For i As Integer = 0 To TempGridCheckMarksSelection.SelectedCount - 1
                 Dim ComprobanteId As Integer = TryCast(TempGridCheckMarksSelection.GetSelectedRow(i), DataRowView)("num_doc")
                 BookId = TryCast(TempGridCheckMarksSelection.GetSelectedRow(i), DataRowView)("BookId")
@@ -227,12 +227,12 @@ Public Class xRNC160010
                 ' again afterwards. A failed removal is ignored.
                 QRcodeBAL.BuildAndInsertQRCode(ComprobanteInfo)
 
-                ' Builds a comma-separated id list. For example, rows with num_doc 15, 22 and 31
-                ' give "15,22,31".
-                If Folios = String.Empty Then
-                    Folios = ComprobanteId.ToString()
+                ' Builds a comma-separated id list per book. For example, rows of one book with
+                ' num_doc 15, 22 and 31 give "15,22,31".
+                If Not Folios.ContainsKey(BookId) Then
+                    Folios(BookId) = ComprobanteId.ToString()
                 Else
-                    Folios = String.Format("{0},{1}", Folios, ComprobanteId)
+                    Folios(BookId) = String.Format("{0},{1}", Folios(BookId), ComprobanteId)
                 End If
             Next
 
@@ -243,11 +243,12 @@ Public Class xRNC160010
                 Throw New Exception("No se ha encontrado el reporte.")
             End If
 
+            ' The report receives one BookId with the comma-joined ids of that book, so it runs
+            ' once per book.
+            For Each BookId In Folios.Keys
             Dim arParams As New ArrayList
             Dim OrderNumber As String = String.Empty
-            arParams.Add(Folios)
-            ' The report receives one BookId only, the one from the last selected row, alongside
-            ' the comma-joined ids of every row.
+            arParams.Add(Folios(BookId))
             arParams.Add(BookId)
             ' These parameters are positional (folio list, book id, 0), so their order has to
             ' match what the ReciboNomina report expects.
@@ -255,6 +256,7 @@ Public Class xRNC160010
 
             Dim Report As New CLS_Report
             Report.PerformReport(ReportInfo.Id, arParams, 0)
+            Next
 
             For Each comprobanteDeExport In comprobantesAExportar
                 Try
@@ -423,8 +425,9 @@ Public Class xRNC160010
                 ComprobanteInfo.ComprobanteBookId = BookId
                 ComprobanteInfo = ComprobanteBAL.GetComprobante(ComprobanteInfo)
 
-                Dim xfrm As New Forms.xFEC750010(ComprobanteInfo) With {.StartPosition = FormStartPosition.CenterParent}
+                Using xfrm As New Forms.xFEC750010(ComprobanteInfo) With {.StartPosition = FormStartPosition.CenterParent}
                 xfrm.ShowDialog(ParentForm)
+                End Using
 
             End If
         Catch ex As Exception
@@ -435,10 +438,12 @@ Public Class xRNC160010
 
     ''' <summary>
     ''' Exports one comprobante to Directorio as a PDF. Directorio must already end in a backslash,
-    ''' because the file name is appended to it directly. Any failure reaches the caller as a new
-    ''' Exception with neither the original message nor an inner exception.
+    ''' because the file name is appended to it directly. Any failure reaches the caller with its
+    ''' message and the original exception as the inner exception.
     ''' </summary>
     Public Sub ExportPDF(ByVal ComprobanteInfo As CLS_ComprobanteInfo, ByVal Directorio As String, ByVal nEmpleado As String, ByVal FhaPago As String)
+        Dim ReportBALQR As New CLS_QRCodeBAL With {.ConnectionString = SystemConnectionString}
+        Dim rptInvoice As ReportDocument = Nothing
         Try
             Dim ReportBAL As New CLS_ReportBAL
             Dim ReportInfo As CLS_ReportInfo = ReportBAL.GetReport("ReciboNomina")
@@ -462,12 +467,11 @@ Public Class xRNC160010
             End If
 
             Dim InvoiceReportPath As String = ReportBAL.GetRPTFilePath(String.Format("{0}\eFactTMP\", Environment.CurrentDirectory), ReportInfo.Id)
-            Dim ReportBALQR As New CLS_QRCodeBAL With {.ConnectionString = SystemConnectionString}
             ' The QR code must be in place before LoadRPT so the report can read it. It is deleted
-            ' after the export, and a failed delete is ignored.
+            ' after the export, also when it fails, and a failed delete is ignored.
             ReportBALQR.BuildAndInsertQRCode(ComprobanteInfo)
 
-            Dim rptInvoice As ReportDocument = CLS_Report.LoadRPT(InvoiceReportPath, Parameters, SystemConnectionString)
+            rptInvoice = CLS_Report.LoadRPT(InvoiceReportPath, Parameters, SystemConnectionString)
             Dim Choosen As String = ""
             ' The name is built as Rfc_Empleado_Serie_Folio_Fecha.pdf. For example, series A,
             ' folio 15 and an empty employee give "{rfc}__A_15_{fecha}.pdf", with a double
@@ -485,16 +489,19 @@ Public Class xRNC160010
             rptInvoice.ExportOptions.DestinationOptions = crDiskFileDestinationOptions
             rptInvoice.Export()
             crDiskFileDestinationOptions = Nothing
+
+        Catch ex As Exception
+            Throw New Exception(ex.Message, ex)
+        Finally
+            If rptInvoice IsNot Nothing Then
             rptInvoice.Close()
             rptInvoice.Dispose()
+            End If
             Try
                 ReportBALQR.DeleteQRCode(ComprobanteInfo)
             Catch ex As Exception
 
             End Try
-
-        Catch ex As Exception
-            Throw New Exception
         End Try
     End Sub
 
