@@ -118,11 +118,12 @@ Public Class xRNC190010
             RecibosBAL = New CLS_ReciboBAL()
             If Not String.IsNullOrEmpty(ButtonEditIdProyect.Text) Then
                 ' ConnectionCancelanet returns Nothing when the connection cannot be verified, and
-                ' that value is passed on to GETRecibos as is. A project Id that is not numeric
-                ' makes CInt throw, which the Catch below handles by re-enabling Consultar.
+                ' that value is passed on to GETRecibos as is. A project Id or a year that is not
+                ' numeric makes CInt throw, which the Catch below handles by re-enabling Consultar.
                 Dim ConString As String = ConnectionCancelanet(CInt(ButtonEditIdProyect.Text))
                 Dim Mes As Integer = SelectMonth()
-                CallBack.RunMethod(New System.Threading.Thread(Sub() RecibosBAL.GETRecibos(CallBack, CInt(ComboBoxEditYear.Text), Mes, ConString)))
+                Dim Anio As Integer = CInt(ComboBoxEditYear.Text)
+                CallBack.RunMethod(New System.Threading.Thread(Sub() RecibosBAL.GETRecibos(CallBack, Anio, Mes, ConString)))
             Else
                 BarButtonItemConsultar.Enabled = True
                 MessageBox.Show("Debe agregar un Id del proyecto", "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -141,7 +142,7 @@ Public Class xRNC190010
 
             With Me
                 ' Year holds the month number from SelectMonth; the year itself is read from
-                ' ComboBoxEditYear.Text inside the thread lambda.
+                ' ComboBoxEditYear.Text before the thread starts.
                 Year = SelectMonth()
 
                 Sqlwhere = String.Empty
@@ -155,7 +156,8 @@ Public Class xRNC190010
 
                 If Not String.IsNullOrEmpty(Sqlwhere) Then
                     ' Se añadio el SelectMonth() 
-                    CallBack.RunMethod(New System.Threading.Thread(Sub() RecibosBAL.UpdateComprobante(CallBack, CInt(.ComboBoxEditYear.Text), Year, Sqlwhere)))
+                    Dim Anio As Integer = CInt(.ComboBoxEditYear.Text)
+                    CallBack.RunMethod(New System.Threading.Thread(Sub() RecibosBAL.UpdateComprobante(CallBack, Anio, Year, Sqlwhere)))
                 End If
             End With
 
@@ -193,12 +195,13 @@ Public Class xRNC190010
                         ComprobanteInfo.ComprobanteBookId = MyBookId
                         ComprobanteInfo = ComprobanteBAL.GetComprobante(ComprobanteInfo)
 
-                        Dim EFacturaForm = New Satelites.Facturak.eFacturasWinForms.xFEC750010(ComprobanteInfo)
+                        Using EFacturaForm = New Satelites.Facturak.eFacturasWinForms.xFEC750010(ComprobanteInfo)
                         With EFacturaForm
                             .StartPosition = FormStartPosition.CenterParent
                             ' Shown modally, owned by the parent form.
                             .ShowDialog(ParentForm)
                         End With
+                        End Using
                     End If
 
 
