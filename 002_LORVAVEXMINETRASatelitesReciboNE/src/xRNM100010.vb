@@ -101,7 +101,7 @@ Public Class xRNM100010
                                 If IsNothing(booktable) OrElse booktable.Rows.Count < 1 Then
                                     ' This check keeps each IdBitacora from being added to the
                                     ' list shown at the end more than once.
-                                    If Not duplicados.Contains(CStr(reg_("IdBitacora"))) Then
+                                    If Not (duplicados & vbNewLine).Contains(vbNewLine & CStr(reg_("IdBitacora")) & vbNewLine) Then
                                         duplicados = String.Format("{0}{1}{2}", duplicados, vbNewLine, reg_("IdBitacora"))
                                     End If
                                     ' Zeroing procesado and both comprobante ids makes the receipt
