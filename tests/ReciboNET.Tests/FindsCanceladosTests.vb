@@ -21,9 +21,9 @@ Public Class FindsCanceladosTests
     <Fact>
     Public Sub Preview_OfReceiptsFromTwoBooks_GivesEachBookItsOwnIds()
         ' Cancelled receipts of two months: each month's CFDIs are kept in a book of their own.
-        Dim Enero As Integer() = CoreTests.AddRecibo(2086, 1, "1", 1000D, 100D, Cancelado:=True)
-        Dim Febrero As Integer() = CoreTests.AddRecibo(2086, 2, "2", 500D, 50D, Cancelado:=True)
-        Assert.NotEqual(Enero(1), Febrero(1))
+        Dim Febrero As Integer() = CoreTests.AddRecibo(2083, 2, "1", 1000D, 100D, Cancelado:=True)
+        Dim Marzo As Integer() = CoreTests.AddRecibo(2083, 3, "2", 500D, 50D, Cancelado:=True)
+        Assert.NotEqual(Febrero(1), Marzo(1))
 
         Dim Printed As New List(Of String)
         Using Screen As New LORVAVEX.MINETRA.Satelites.ReciboNET.xRNC160010
@@ -32,7 +32,7 @@ Public Class FindsCanceladosTests
             Dim View = CType(Member("GridView1"), DevExpress.XtraGrid.Views.Grid.GridView)
             For Handle = 0 To View.RowCount - 1
                 Dim Row = CType(View.GetRow(Handle), DataRowView)
-                For Each Recibo In {Enero, Febrero}
+                For Each Recibo In {Febrero, Marzo}
                     If CInt(Row("num_doc")) = Recibo(0) AndAlso CInt(Row("BookId")) = Recibo(1) Then View.SelectRow(Handle)
                 Next
             Next
@@ -45,12 +45,12 @@ Public Class FindsCanceladosTests
 
         Dim Runs = Printed.Select(Function(Pdf) Text.RegularExpressions.Regex.Match(Pdf, "@ComprobanteId = ([0-9,]*)\) '\n\(@ComprobanteBookId = ([0-9]*)\)")).
                            Select(Function(Found) Found.Groups(1).Value & "|" & Found.Groups(2).Value).OrderBy(Function(Run) Run)
-        Assert.Equal({$"{Enero(0)}|{Enero(1)}", $"{Febrero(0)}|{Febrero(1)}"}.OrderBy(Function(Run) Run), Runs)
+        Assert.Equal({$"{Febrero(0)}|{Febrero(1)}", $"{Marzo(0)}|{Marzo(1)}"}.OrderBy(Function(Run) Run), Runs)
     End Sub
 
     <Fact>
     Public Sub StartImportation_LogsAMissingInvoiceUnderItsOwnEntry_NotThePreviousIdentifiers()
-        Dim Sent As CLS_ComprobanteInfo = Stored(CoreTests.AddRecibo(2086, 3, "3", 900D, 90D))
+        Dim Sent As CLS_ComprobanteInfo = Stored(CoreTests.AddRecibo(2083, 4, "3", 900D, 90D))
         Dim Missing As String = Guid.NewGuid().ToString()
         Dim LastEntry = SqlHelper.ExecuteScalar("select coalesce(max(id), 0) from gbitacora", CONFIG.SystemConnectionString)
 
