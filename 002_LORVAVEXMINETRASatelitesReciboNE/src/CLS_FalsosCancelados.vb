@@ -334,7 +334,8 @@ Public Class CLS_FalsosCancelados
             strSqlYear.AppendLine("FROM dbconf_bloq")
             ' Only active blocks are used, and the bare eFact_Cfds book is excluded.
             strSqlYear.AppendLine("WHERE des_bloq LIKE 'eFact_Cfds%' AND estatus = 'A' AND des_bloq <> 'eFact_Cfds'")
-            strSqlYear.AppendLine("SELECT * FROM @AllYears WHERE [year] > 2017")
+            ' Ascending, so the last entry is the latest year.
+            strSqlYear.AppendLine("SELECT * FROM @AllYears WHERE [year] > 2017 ORDER BY [year]")
             Dim dtYears As DataTable = SqlHelper.ExecuteDatatable(strSqlYear.ToString, CONFIG.SystemConnectionString)
             ' Returns an empty list when no year above 2017 is found.
             If dtYears IsNot Nothing AndAlso dtYears.Rows.Count > 0 Then
