@@ -14,10 +14,6 @@ Public Class FindsCanceladosTests
     Public Sub New(Fixture As InstallFixture)
     End Sub
 
-    Private Shared Function Stored(Recibo As Integer()) As CLS_ComprobanteInfo
-        Return New CLS_ComprobanteBAL().GetComprobante(New CLS_ComprobanteInfo With {.Id = Recibo(0), .ComprobanteBookId = Recibo(1)})
-    End Function
-
     <Fact>
     Public Sub Preview_OfReceiptsFromTwoBooks_GivesEachBookItsOwnIds()
         ' Cancelled receipts of two months: each month's CFDIs are kept in a book of their own.
@@ -50,7 +46,7 @@ Public Class FindsCanceladosTests
 
     <Fact>
     Public Sub StartImportation_LogsAMissingInvoiceUnderItsOwnEntry_NotThePreviousIdentifiers()
-        Dim Sent As CLS_ComprobanteInfo = Stored(CoreTests.AddRecibo(2083, 4, "3", 900D, 90D))
+        Dim Sent As CLS_ComprobanteInfo = FindsRecibosTests.Stored(CoreTests.AddRecibo(2083, 4, "3", 900D, 90D))
         Dim Missing As String = Guid.NewGuid().ToString()
         Dim LastEntry = SqlHelper.ExecuteScalar("select coalesce(max(id), 0) from gbitacora", CONFIG.SystemConnectionString)
 

@@ -18,7 +18,7 @@ Public Class FindsRecibosTests
     Public Sub New(Fixture As InstallFixture)
     End Sub
 
-    Private Shared Function Stored(Recibo As Integer()) As CLS_ComprobanteInfo
+    Friend Shared Function Stored(Recibo As Integer()) As CLS_ComprobanteInfo
         Return New CLS_ComprobanteBAL().GetComprobante(New CLS_ComprobanteInfo With {.Id = Recibo(0), .ComprobanteBookId = Recibo(1)})
     End Function
 
