@@ -24,8 +24,7 @@ Public Class FindsCanceladosTests
         Dim Printed As New List(Of String)
         Using Screen As New LORVAVEX.MINETRA.Satelites.ReciboNET.xRNC160010
             Screen.Show()
-            Dim Member = Function(Name As String) GetType(LORVAVEX.MINETRA.Satelites.ReciboNET.xRNC160010).GetProperty(Name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Screen)
-            Dim View = CType(Member("GridView1"), DevExpress.XtraGrid.Views.Grid.GridView)
+            Dim View = FindsRecibosTests.Item(Of DevExpress.XtraGrid.Views.Grid.GridView)(Screen, "GridView1")
             For Handle = 0 To View.RowCount - 1
                 Dim Row = CType(View.GetRow(Handle), DataRowView)
                 For Each Recibo In {Febrero, Marzo}
@@ -34,7 +33,7 @@ Public Class FindsCanceladosTests
             Next
             Assert.Equal(2, View.SelectedRowsCount)
             ' Each report shown is the PDF the report stand-in wrote, listing its parameters.
-            Dim Shown = ShownDialogs.Run(Sub() CType(Member("ViewBarButtonItem"), DevExpress.XtraBars.BarButtonItem).PerformClick(),
+            Dim Shown = ShownDialogs.Run(Sub() FindsRecibosTests.Item(Of DevExpress.XtraBars.BarButtonItem)(Screen, "ViewBarButtonItem").PerformClick(),
                                          Sub(Form) Printed.Add(IO.File.ReadAllText(IO.Path.Combine(Environment.CurrentDirectory, "eFactTMP", "RPT", "ReciboNomina.pdf"), Text.Encoding.GetEncoding("ISO-8859-1"))))
             Assert.All(Shown, Sub(Form) Assert.IsAssignableFrom(Of Windows.Forms.Form)(Form))
         End Using

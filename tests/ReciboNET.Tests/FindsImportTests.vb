@@ -30,10 +30,6 @@ Public Class FindsImportTests
                End Sub
     End Function
 
-    Private Shared Function Member(Of T)(Owner As Object, Name As String) As T
-        Return CType(Owner.GetType().GetProperty(Name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(Owner), T)
-    End Function
-
     <Fact>
     Public Sub XmlImportWithoutErrorsAfterOneWithErrorsIsReportedCorrect()
         Using Import As New CTRL_ImportXml
@@ -50,7 +46,7 @@ Public Class FindsImportTests
     Public Sub ExcelTemplateDownloadCancelledWritesNothing()
         File.Delete("LayoutNomina.xls")
         Using Screen As New xRNC130010
-            Dim Shown = ShownDialogs.Run(Sub() Member(Of DevExpress.XtraBars.BarButtonItem)(Screen, "DownloadExcelBarButtonItem").PerformClick())
+            Dim Shown = ShownDialogs.Run(Sub() FindsRecibosTests.Item(Of DevExpress.XtraBars.BarButtonItem)(Screen, "DownloadExcelBarButtonItem").PerformClick())
             Assert.IsAssignableFrom(Of Form)(Assert.Single(Shown))
         End Using
         Assert.False(File.Exists("LayoutNomina.xls"))
@@ -94,7 +90,7 @@ Public Class FindsImportTests
     ''' The conciliation's rows as "employee, receipt found, duplicate".
     ''' </summary>
     Private Shared Function Conciliated(Screen As xRNC170010) As IEnumerable(Of String)
-        Return CType(Member(Of DevExpress.XtraGrid.GridControl)(Screen, "GridControl1").DataSource, Collections.IList).Cast(Of Object)().Select(
+        Return CType(FindsRecibosTests.Item(Of DevExpress.XtraGrid.GridControl)(Screen, "GridControl1").DataSource, Collections.IList).Cast(Of Object)().Select(
             Function(Row) String.Join(" ", {"Num_Empleado", "ExistRecibo", "Duplicado"}.Select(Function(Name) Row.GetType().GetProperty(Name).GetValue(Row).ToString())))
     End Function
 
@@ -109,16 +105,16 @@ Public Class FindsImportTests
         Dim List = Workbook("Trabajadores", {"CLAVE_TRABAJADOR", "TOTAL"}, {"1", "1000"}, {"2", "500"})
         Using Screen As New xRNC170010
             Screen.Show()
-            ShownDialogs.Run(Sub() Member(Of DevExpress.XtraEditors.ButtonEdit)(Screen, "ButtonEdit1").PerformClick(New DevExpress.XtraEditors.Controls.EditorButton()), Choose(List))
-            Dim Conciliar = Member(Of DevExpress.XtraBars.BarButtonItem)(Screen, "ConciliarBarButtonItem")
-            Member(Of DevExpress.XtraEditors.DateEdit)(Screen, "DateEdit1").EditValue = New Date(2086, 3, 15)
+            ShownDialogs.Run(Sub() FindsRecibosTests.Item(Of DevExpress.XtraEditors.ButtonEdit)(Screen, "ButtonEdit1").PerformClick(New DevExpress.XtraEditors.Controls.EditorButton()), Choose(List))
+            Dim Conciliar = FindsRecibosTests.Item(Of DevExpress.XtraBars.BarButtonItem)(Screen, "ConciliarBarButtonItem")
+            FindsRecibosTests.Item(Of DevExpress.XtraEditors.DateEdit)(Screen, "DateEdit1").EditValue = New Date(2086, 3, 15)
 
             For Click = 1 To 2
                 Assert.Empty(ShownDialogs.Run(Sub() Conciliar.PerformClick()))
                 Assert.Equal({"1 True False", "2 True False", "1 True True"}, Conciliated(Screen))
             Next
 
-            Member(Of DevExpress.XtraEditors.DateEdit)(Screen, "DateEdit1").EditValue = New Date(2086, 3, 16)
+            FindsRecibosTests.Item(Of DevExpress.XtraEditors.DateEdit)(Screen, "DateEdit1").EditValue = New Date(2086, 3, 16)
             Assert.Empty(ShownDialogs.Run(Sub() Conciliar.PerformClick()))
             Assert.Equal({"1 False False", "2 True False"}, Conciliated(Screen))
         End Using
@@ -132,7 +128,7 @@ Public Class FindsImportTests
         For Each List In {NoColumns, NotAWorkbook}
             Using Screen As New xRNC170010
                 Screen.Show()
-                Dim Shown = ShownDialogs.Run(Sub() Member(Of DevExpress.XtraEditors.ButtonEdit)(Screen, "ButtonEdit1").PerformClick(New DevExpress.XtraEditors.Controls.EditorButton()), Choose(List))
+                Dim Shown = ShownDialogs.Run(Sub() FindsRecibosTests.Item(Of DevExpress.XtraEditors.ButtonEdit)(Screen, "ButtonEdit1").PerformClick(New DevExpress.XtraEditors.Controls.EditorButton()), Choose(List))
                 Assert.Equal(2, Shown.Count)
                 Assert.IsType(Of String)(Shown(1))
                 Assert.Equal(Cursors.Default, Screen.Cursor)

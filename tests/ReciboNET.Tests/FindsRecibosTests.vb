@@ -29,8 +29,8 @@ Public Class FindsRecibosTests
     ''' <summary>
     ''' A control or component of the screen, by its designer name.
     ''' </summary>
-    Private Shared Function Item(Of T)(Form As Form, Name As String) As T
-        Return CType(Form.GetType().GetProperty(Name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).GetValue(Form), T)
+    Friend Shared Function Item(Of T)(Owner As Object, Name As String) As T
+        Return CType(Owner.GetType().GetProperty(Name, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Public Or Reflection.BindingFlags.Instance).GetValue(Owner), T)
     End Function
 
     ''' <summary>
