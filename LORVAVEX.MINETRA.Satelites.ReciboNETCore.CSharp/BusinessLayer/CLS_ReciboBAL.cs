@@ -21,9 +21,7 @@ namespace LORVAVEX.MINETRA.Satelites.ReciboNETCore.BusinessLayer
         /// </summary>
         public bool IsValid2Continue(string ClaveNomina)
         {
-            bool bResult = false;
-            bResult = !m_ReciboDAL.ClaveNominaExists(ClaveNomina);
-            return bResult;
+            return !m_ReciboDAL.ClaveNominaExists(ClaveNomina);
         }
 
         /// <summary>
@@ -73,10 +71,8 @@ namespace LORVAVEX.MINETRA.Satelites.ReciboNETCore.BusinessLayer
                     }
                 }
             }
-            catch (Exception ex)
+            catch (Exception)
             {
-                ProjectData.SetProjectError(ex);
-                ProjectData.ClearProjectError();
             }
         }
 
@@ -170,15 +166,14 @@ namespace LORVAVEX.MINETRA.Satelites.ReciboNETCore.BusinessLayer
                 // Parsing follows the current culture; an unparseable date is rethrown with the
                 // method name prefixed.
                 DateTime oFechaPago = Convert.ToDateTime(Fecha);
-                int sDiaPago = oFechaPago.Day;
-                int sMesPago = oFechaPago.Month;
-                int sAnoPago = oFechaPago.Year;
+                int iDiaPago = oFechaPago.Day;
+                int iMesPago = oFechaPago.Month;
+                int iAnoPago = oFechaPago.Year;
                 // Month and day are zero-padded, so 5 March 2024 becomes "2024-03-05".
-                sResult = string.Format("{0}-{1:00}-{2:00}", sAnoPago, sMesPago, sDiaPago);
+                sResult = string.Format("{0}-{1:00}-{2:00}", iAnoPago, iMesPago, iDiaPago);
             }
             catch (Exception ex)
             {
-                ProjectData.SetProjectError(ex);
                 throw new Exception(string.Format("ParceDateNomina:{0}", ex.Message));
             }
             return sResult;
@@ -202,10 +197,10 @@ namespace LORVAVEX.MINETRA.Satelites.ReciboNETCore.BusinessLayer
                     // A new DAO is created on each call with this instance's connection string.
                     m_ComprobanteDAO = new global::LORVAVEX.MINETRA.Satelites.Facturak.CLS_ComprobanteDAO() { ConnectionString = ConnectionString };
                     var oGeneralConfigBAL = new global::LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_GeneralConfigBAL() { ConnectionString = ConnectionString };
-                    var sGeneralConfigInfo = oGeneralConfigBAL.LoadGeneralConfiguracion();
+                    var oGeneralConfigInfo = oGeneralConfigBAL.LoadGeneralConfiguracion();
                     // When PDFs are stored in the database the file path is blanked before saving
                     // the status.
-                    ComprobanteInfo.PDFFile = Conversions.ToString(Interaction.IIf(sGeneralConfigInfo.SavePDFInDB, "", ComprobanteInfo.PDFFile));
+                    ComprobanteInfo.PDFFile = oGeneralConfigInfo.SavePDFInDB ? "" : ComprobanteInfo.PDFFile;
                     iResult = m_ComprobanteDAO.UpdateStatusComprobante(ComprobanteInfo);
                 }
                 else
@@ -226,25 +221,23 @@ namespace LORVAVEX.MINETRA.Satelites.ReciboNETCore.BusinessLayer
             // Always returns 0; callers cannot use the result to detect success.
             int iResult = default;
             var oGeneralConfigBAL = new global::LORVAVEX.MINETRA.Satelites.Facturak.BusinessLayer.CLS_GeneralConfigBAL();
-            var sGeneralConfigInfo = oGeneralConfigBAL.LoadGeneralConfiguracion();
+            var oGeneralConfigInfo = oGeneralConfigBAL.LoadGeneralConfiguracion();
             // Nothing is done unless configuration exists, a project is set and automatic sending
             // is enabled.
-            if (sGeneralConfigInfo != null && sGeneralConfigInfo.IdGuardataProject > 0 && sGeneralConfigInfo.IsAutomaticSending2Guardata)
+            if (oGeneralConfigInfo != null && oGeneralConfigInfo.IdGuardataProject > 0 && oGeneralConfigInfo.IsAutomaticSending2Guardata)
             {
-                var oProjectInfo = new CoreFoundation.CHK_NET.EntityObjects.CLS_ProjectInfo();
-                string sConnectionString = null;
                 // The locally stored project list is tried first; the license service is queried
                 // only when that gives no connection string.
-                sConnectionString = FindProjectSinfGuardata("Guardata");
+                string sConnectionString = FindProjectSinfGuardata("Guardata");
                 if (string.IsNullOrWhiteSpace(sConnectionString))
                 {
-                    var iLicenseServiceProxy = new CoreFoundation.Chk_Net.BusinessLayer.CLS_LicenseServiceProxy();
-                    iLicenseServiceProxy.LicenseServiceActive();
+                    var oLicenseServiceProxy = new CoreFoundation.Chk_Net.BusinessLayer.CLS_LicenseServiceProxy();
+                    oLicenseServiceProxy.LicenseServiceActive();
                     // The project is looked up locally first and fetched from the license service
                     // only when missing.
-                    oProjectInfo = new CoreFoundation.Chk_Net.BusinessLayer.CLS_Project().GetProjectFromSys(MOD_General.gGeneralConfig.IdGuardataProject);
+                    var oProjectInfo = new CoreFoundation.Chk_Net.BusinessLayer.CLS_Project().GetProjectFromSys(MOD_General.gGeneralConfig.IdGuardataProject);
                     if (oProjectInfo == null)
-                        oProjectInfo = iLicenseServiceProxy.GetProject(MOD_General.gGeneralConfig.IdGuardataProject);
+                        oProjectInfo = oLicenseServiceProxy.GetProject(MOD_General.gGeneralConfig.IdGuardataProject);
                     sConnectionString = SqlHelper.BuildSQLConnectionString(oProjectInfo.EbookServer, oProjectInfo.EbookUser, oProjectInfo.EbookPassword, oProjectInfo.EbookDatabase);
                 }
                 Facturak.Business.CLS_IoXMLBAL.CLS_Interface2GuardataCore oInterface2GuardataCore = new Facturak.Business.CLS_IoXMLBAL.CLS_Interface2GuardataCore();
@@ -254,8 +247,7 @@ namespace LORVAVEX.MINETRA.Satelites.ReciboNETCore.BusinessLayer
                 try
                 {
                     var oGMaestraBAL = new Facturak.Business.CLS_gMaestraBAL();
-                    var oGMaestraInfo = new Facturak.Entity.CLS_gMaestraInfo();
-                    oGMaestraInfo = oGMaestraBAL.GetEntityObjectsByUUID(ComprobanteInfo.UUID, sConnectionString);
+                    var oGMaestraInfo = oGMaestraBAL.GetEntityObjectsByUUID(ComprobanteInfo.UUID, sConnectionString);
                     // An existing archive record is updated in place; otherwise the document is
                     // sent as a new cancellation or importation.
                     if (oGMaestraInfo != null && oGMaestraInfo.ID > 0)
@@ -284,9 +276,7 @@ namespace LORVAVEX.MINETRA.Satelites.ReciboNETCore.BusinessLayer
                 catch (Exception ex)
                 {
                     // Errors are shown to the user and not rethrown, so the caller continues.
-                    ProjectData.SetProjectError(ex);
                     MessageBox.Show(ex.Message, "Información", MessageBoxButtons.OK, MessageBoxIcon.Asterisk);
-                    ProjectData.ClearProjectError();
                 }
             }
             return iResult;
@@ -303,8 +293,8 @@ namespace LORVAVEX.MINETRA.Satelites.ReciboNETCore.BusinessLayer
             string sResult = null;
             try
             {
-                var oLicenseServiceProxy = new CoreFoundation.Chk_Net.BusinessLayer.CLS_Project();
-                var ollstProject = oLicenseServiceProxy.DeserializeProjects();
+                var oProjectBAL = new CoreFoundation.Chk_Net.BusinessLayer.CLS_Project();
+                var ollstProject = oProjectBAL.DeserializeProjects();
                 if (ollstProject != null && ollstProject.Count > 0)
                 {
                     // A null project name matches no case and returns null.
@@ -345,12 +335,10 @@ namespace LORVAVEX.MINETRA.Satelites.ReciboNETCore.BusinessLayer
                     }
                 }
             }
-            catch (Exception ex)
+            catch (Exception)
             {
                 // Any failure is swallowed and returns null, which makes the caller fall back to
                 // the license service.
-                ProjectData.SetProjectError(ex);
-                ProjectData.ClearProjectError();
             }
             return sResult;
         }
@@ -368,10 +356,8 @@ namespace LORVAVEX.MINETRA.Satelites.ReciboNETCore.BusinessLayer
                 // On failure 0 is returned instead of an exception.
                 iResult = m_ReciboDAL.ActualizarStatusRecibos(ComprobanteBookId, Id);
             }
-            catch (Exception ex)
+            catch (Exception)
             {
-                ProjectData.SetProjectError(ex);
-                ProjectData.ClearProjectError();
             }
             return iResult;
         }
@@ -390,8 +376,7 @@ namespace LORVAVEX.MINETRA.Satelites.ReciboNETCore.BusinessLayer
             CFDLib.Entities.Cfd40.Comprobante oResult = null;
             try
             {
-                CFDLib.Entities.Cfd40.Comprobante ofacturaJava;
-                ofacturaJava = new CFDLib.Entities.Cfd40.Comprobante() { Version = "4.0", ExportacionSAT = "01" };
+                var ofacturaJava = new CFDLib.Entities.Cfd40.Comprobante() { Version = "4.0", ExportacionSAT = "01" };
                 decimal iDescuentoNomina = 0;
                 // The invoice date is kept and combined with the current time of day.
                 ofacturaJava.Fecha = new DateTime(OperacionInfo.InvoiceDate.Year, OperacionInfo.InvoiceDate.Month, OperacionInfo.InvoiceDate.Day, DateAndTime.Now.Hour, DateAndTime.Now.Minute, DateAndTime.Now.Second);
@@ -426,7 +411,7 @@ namespace LORVAVEX.MINETRA.Satelites.ReciboNETCore.BusinessLayer
                 // The first receipt's Total must equal SubTotal minus Descuento exactly; e.g.
                 // percepciones 1000, otros pagos 50 and deducciones 300 require Total 750, or the
                 // conversion fails.
-                if (Convert.ToDecimal(ListaNomina[0].Total) != Convert.ToDecimal(ofacturaJava.SubTotal - ofacturaJava.Descuento)) throw new Exception("El atributo Total no coincide (Percepciones : " + Conversions.ToString(ofacturaJava.SubTotal) + "   Deducciones : " + Conversions.ToString(ofacturaJava.Descuento) + ")");
+                if (ListaNomina[0].Total != ofacturaJava.SubTotal - ofacturaJava.Descuento) throw new Exception("El atributo Total no coincide (Percepciones : " + Conversions.ToString(ofacturaJava.SubTotal) + "   Deducciones : " + Conversions.ToString(ofacturaJava.Descuento) + ")");
                 ofacturaJava.Total = ofacturaJava.SubTotal - ofacturaJava.Descuento;
                 ofacturaJava.TipoDeComprobante = "N";
                 ofacturaJava.Conceptos = new CFDLib.Entities.Cfd40.Conceptos();

@@ -15,7 +15,7 @@ namespace LORVAVEX.MINETRA.Satelites.ReciboNETCore.BusinessLayer
         public const string m_BookName = "eRecibos";
         public const string m_BookDescription = "";
         public const string m_Version = "4.4.7.10";
-        private DataLayer.CLS_ReciboTMPDAL m_ReciboDAL;
+        private DataLayer.CLS_ReciboTMPDAL m_ReciboTMPDAL;
         #endregion
 
         #region Propiedades
@@ -25,15 +25,15 @@ namespace LORVAVEX.MINETRA.Satelites.ReciboNETCore.BusinessLayer
         /// </summary>
         public string ConnectionString
         {
-            get { return m_ReciboDAL.ConnectionString; }
-            set { m_ReciboDAL.ConnectionString = value; }
+            get { return m_ReciboTMPDAL.ConnectionString; }
+            set { m_ReciboTMPDAL.ConnectionString = value; }
         }
         #endregion
 
         #region Constructores
         public CLS_ReciboTMPBLL()
         {
-            m_ReciboDAL = new DataLayer.CLS_ReciboTMPDAL();
+            m_ReciboTMPDAL = new DataLayer.CLS_ReciboTMPDAL();
         }
         #endregion
 
@@ -43,12 +43,12 @@ namespace LORVAVEX.MINETRA.Satelites.ReciboNETCore.BusinessLayer
         /// <returns>Table</returns>
         public DataTable GetRecibo()
         {
-            return m_ReciboDAL.GetRecibo();
+            return m_ReciboTMPDAL.GetRecibo();
         }
 
         public void DeleteFile()
         {
-            m_ReciboDAL.DeleteFile();
+            m_ReciboTMPDAL.DeleteFile();
         }
     }
 }
