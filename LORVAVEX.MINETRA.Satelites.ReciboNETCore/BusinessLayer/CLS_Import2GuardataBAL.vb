@@ -5,29 +5,24 @@ Namespace BusinessLayer
         ''' Fixed when the instance is created, so later changes to the working directory do not
         ''' move it.
         ''' </summary>
-        Private path As String = String.Format("{0}\Temp", Environment.CurrentDirectory)
+        Private TempFolder As String = String.Format("{0}\Temp", Environment.CurrentDirectory)
         Public Function GetBookNameFromeFact_Cfds(ByVal ComprobanteBookId As Integer) As String
-            Dim collectionValues As String
-
-            collectionValues = ImportDAL.GetBookNameFromeFact_Cfds(ComprobanteBookId)
-            Return collectionValues
+            Return ImportDAL.GetBookNameFromeFact_Cfds(ComprobanteBookId)
         End Function
         Public Function GetFieldXML(ByVal ComprobanteBookId As Integer, ByVal ComprobanteId As Integer, ByVal BookName As String) As String
-            Dim collectionValues As String
-            collectionValues = ImportDAL.GetFieldXML(ComprobanteBookId, ComprobanteId, BookName)
-            Return collectionValues
+            Return ImportDAL.GetFieldXML(ComprobanteBookId, ComprobanteId, BookName)
         End Function
         Public Function CreateXMLFile(NameDocument As String, XMLContent As String) As String
-            Dim filePath = String.Format("{0}\{1}", path, NameDocument)
-            If Not IO.Directory.Exists(path) Then
-                IO.Directory.CreateDirectory(path)
+            Dim filePath = String.Format("{0}\{1}", TempFolder, NameDocument)
+            If Not IO.Directory.Exists(TempFolder) Then
+                IO.Directory.CreateDirectory(TempFolder)
             End If
             Dim xmlDoc As New Xml.XmlDocument()
 
             ' Malformed content throws here, before any file is written.
             xmlDoc.LoadXml(XMLContent)
             ' Overwrites an existing file of the same name.
-            Using writer As Xml.XmlWriter = Xml.XmlWriter.Create(String.Format("{0}\{1}", path, NameDocument))
+            Using writer As Xml.XmlWriter = Xml.XmlWriter.Create(filePath)
                 xmlDoc.Save(writer)
             End Using
             Return filePath
@@ -35,8 +30,8 @@ Namespace BusinessLayer
         Public Sub DeleteTempFolder()
             ' Removes the folder recursively, including every file CreateXMLFile wrote, so call it
             ' only after those files are imported.
-            If System.IO.Directory.Exists(path) Then
-                System.IO.Directory.Delete(path, True)
+            If System.IO.Directory.Exists(TempFolder) Then
+                System.IO.Directory.Delete(TempFolder, True)
             End If
         End Sub
     End Class

@@ -236,8 +236,8 @@ Namespace BusinessLayer
             Dim oBancosSATBL As New CLS_SATBancosBAL
             structures.Add(oBancosSATBL.GetBookStructure(m_AssemblyName))
 
-            Dim oSatEstadosDALCLS As New CLS_SATEstadosBAL
-            structures.Add(oSatEstadosDALCLS.GetBookStructure(m_AssemblyName))
+            Dim oSatEstadosBAL As New CLS_SATEstadosBAL
+            structures.Add(oSatEstadosBAL.GetBookStructure(m_AssemblyName))
 
             Dim oSATOrigenRecursoBAL As New CLS_SATOrigenRecursoBAL
             structures.Add(oSATOrigenRecursoBAL.GetBookStructure(m_AssemblyName))
@@ -351,7 +351,7 @@ Namespace BusinessLayer
                                                                              "Asistente de configuración inicial",
                                                                              "",
                                                                              "EXE",
-                                                                             $"{mDefaultReciboNetExe}",
+                                                                             mDefaultReciboNetExe,
                                                                              "&USR &PASS AALA",
                                                                              Nothing,
                                                                              "http://www.screencast.com/users/demo/folders/ReciboNet/media/3ebbc710-8cdd-4217-bceb-cdd26dc1aaa0",
@@ -359,13 +359,11 @@ Namespace BusinessLayer
                                                                              "")
 
 
-                ' This entry passes AAK2, while the Configuración Avanzada entry with the same
-                ' caption passes AAK.
                 Dim iMenuOptionCFDI As Integer = oMenuBAL.CreateMenuOption(InitialSetupMenuId,
                                                       "Configuración de facturación",
                                                       "",
                                                       "EXE",
-                                                      $"{mDefaultReciboNetExe}",
+                                                      mDefaultReciboNetExe,
                                                       "&USR &PASS AAK2",
                                                       Nothing,
                                                       "http://www.youtube.com/watch?v=adJTE6wf0TI",
@@ -376,18 +374,18 @@ Namespace BusinessLayer
                                                       "Configuración General",
                                                       "",
                                                       "EXE",
-                                                      $"{mDefaultReciboNetExe}",
+                                                      mDefaultReciboNetExe,
                                                       "&USR &PASS AAB",
                                                       Nothing,
                                                       "http://www.screencast.com/users/demo/folders/ReciboNet/media/cf1e7a01-998e-4f10-a0bf-df9de99afd9e",
                                                       m_AssemblyName,
                                                       "")
 
-                Dim oMenuOptionCompania As Integer = oMenuBAL.CreateMenuOption(InitialSetupMenuId,
+                Dim iMenuOptionCompania As Integer = oMenuBAL.CreateMenuOption(InitialSetupMenuId,
                                                       "Datos de la Empresa",
                                                       "",
                                                       "EXE",
-                                                      $"{mDefaultReciboNetExe}",
+                                                      mDefaultReciboNetExe,
                                                       "&USR &PASS AA",
                                                       Nothing,
                                                       "http://www.screencast.com/users/demo/folders/ReciboNet/media/88bb23f5-1770-4be5-b295-b1948ff7046d",
@@ -395,11 +393,11 @@ Namespace BusinessLayer
                                                       "")
 
 
-                Dim oMenuOptionSucursal As Integer = oMenuBAL.CreateMenuOption(InitialSetupMenuId,
+                Dim iMenuOptionSucursal As Integer = oMenuBAL.CreateMenuOption(InitialSetupMenuId,
                                                       "Sucursales",
                                                       "",
                                                       "EXE",
-                                                      $"{mDefaultReciboNetExe}",
+                                                      mDefaultReciboNetExe,
                                                       "&USR &PASS AC",
                                                       Nothing,
                                                       "http://www.screencast.com/users/demo/folders/ReciboNet/media/72f11371-10fa-4733-80a5-2ed197d5d3c7",
@@ -407,11 +405,11 @@ Namespace BusinessLayer
                                                       "")
 
 
-                Dim oMenuOptionCertificados As Integer = oMenuBAL.CreateMenuOption(InitialSetupMenuId,
+                Dim iMenuOptionCertificados As Integer = oMenuBAL.CreateMenuOption(InitialSetupMenuId,
                                                       "Certificados",
                                                       "",
                                                       "EXE",
-                                                      $"{mDefaultReciboNetExe}",
+                                                      mDefaultReciboNetExe,
                                                       "&USR &PASS AD",
                                                       Nothing,
                                                       "http://www.screencast.com/users/demo/folders/ReciboNet/media/7173cfc9-7df5-4460-a4f3-5a86671a7294",
@@ -419,11 +417,11 @@ Namespace BusinessLayer
                                                       "")
 
 
-                Dim oMenuOptionSeries As Integer = oMenuBAL.CreateMenuOption(InitialSetupMenuId,
+                Dim iMenuOptionSeries As Integer = oMenuBAL.CreateMenuOption(InitialSetupMenuId,
                                               "Series/Folios",
                                               "",
                                               "EXE",
-                                              $"{mDefaultReciboNetExe}",
+                                              mDefaultReciboNetExe,
                                               "&USR &PASS AE",
                                               Nothing,
                                               "http://www.screencast.com/users/demo/folders/ReciboNet/media/63cc3d2e-a77e-41d8-b81d-e30de2d4a907",
@@ -435,7 +433,7 @@ Namespace BusinessLayer
                                                       "Formatos de Impresión",
                                                       "",
                                                       "EXE",
-                                                      $"{mDefaultReciboNetExe}",
+                                                      mDefaultReciboNetExe,
                                                       "&USR &PASS AG",
                                                       Nothing,
                                                       "http://www.screencast.com/users/demo/folders/ReciboNet/media/beb9c835-3c35-4d63-88c3-6a87a16f8d0c",
@@ -446,7 +444,7 @@ Namespace BusinessLayer
                                                       "Plantillas de correo",
                                                       "",
                                                       "EXE",
-                                                      $"{mDefaultReciboNetExe}",
+                                                      mDefaultReciboNetExe,
                                                       "&USR &PASS AF",
                                                       Nothing,
                                                       "http://www.screencast.com/users/demo/folders/ReciboNet/media/896787c3-cb31-4482-9c71-ad005cd8a6d0",
@@ -455,11 +453,11 @@ Namespace BusinessLayer
 
                 ' Control de Folios appears under both Inicializar Sistema and Configuración
                 ' Básica with code AE3 and an empty help link.
-                Dim oControlFoliosId As Integer = oMenuBAL.CreateMenuOption(InitialSetupMenuId,
+                Dim iControlFoliosId As Integer = oMenuBAL.CreateMenuOption(InitialSetupMenuId,
                                                       "Control de Folios",
                                                       "",
                                                       "EXE",
-                                                      $"{mDefaultReciboNetExe}",
+                                                      mDefaultReciboNetExe,
                                                       "&USR &PASS AE3",
                                                       Nothing,
                                                       "",
@@ -475,7 +473,7 @@ Namespace BusinessLayer
                                                       "Datos de la Empresa",
                                                       "",
                                                       "EXE",
-                                                      $"{mDefaultReciboNetExe}",
+                                                      mDefaultReciboNetExe,
                                                       "&USR &PASS AA",
                                                       Nothing,
                                                       "http://www.screencast.com/users/demo/folders/ReciboNet/media/88bb23f5-1770-4be5-b295-b1948ff7046d",
@@ -486,7 +484,7 @@ Namespace BusinessLayer
                                                       "Sucursales",
                                                       "",
                                                       "EXE",
-                                                      $"{mDefaultReciboNetExe}",
+                                                      mDefaultReciboNetExe,
                                                       "&USR &PASS AC",
                                                       Nothing,
                                                       "http://www.screencast.com/users/demo/folders/ReciboNet/media/72f11371-10fa-4733-80a5-2ed197d5d3c7",
@@ -498,7 +496,7 @@ Namespace BusinessLayer
                                                       "Certificados",
                                                       "",
                                                       "EXE",
-                                                      $"{mDefaultReciboNetExe}",
+                                                      mDefaultReciboNetExe,
                                                       "&USR &PASS AD",
                                                       Nothing,
                                                       "http://www.screencast.com/users/demo/folders/ReciboNet/media/7173cfc9-7df5-4460-a4f3-5a86671a7294",
@@ -510,18 +508,18 @@ Namespace BusinessLayer
                                               "Series/Folios",
                                               "",
                                               "EXE",
-                                              $"{mDefaultReciboNetExe}",
+                                              mDefaultReciboNetExe,
                                               "&USR &PASS AE",
                                               Nothing,
                                               "http://www.screencast.com/users/demo/folders/ReciboNet/media/63cc3d2e-a77e-41d8-b81d-e30de2d4a907",
                                               m_AssemblyName,
                                               "")
 
-                Dim oControlFactId As Integer = oMenuBAL.CreateMenuOption(BasicConfigurationId,
+                Dim iControlFactId As Integer = oMenuBAL.CreateMenuOption(BasicConfigurationId,
                                                       "Control de Folios",
                                                       "",
                                                       "EXE",
-                                                      $"{mDefaultReciboNetExe}",
+                                                      mDefaultReciboNetExe,
                                                       "&USR &PASS AE3",
                                                       Nothing,
                                                       "",
@@ -538,7 +536,7 @@ Namespace BusinessLayer
                                                       "Configuración de facturación",
                                                       "",
                                                       "EXE",
-                                                      $"{mDefaultReciboNetExe}",
+                                                      mDefaultReciboNetExe,
                                                       "&USR &PASS AAK2",
                                                       Nothing,
                                                       "http://www.youtube.com/watch?v=adJTE6wf0TI",
@@ -548,7 +546,7 @@ Namespace BusinessLayer
                                                       "Configuración de General",
                                                       "",
                                                       "EXE",
-                                                      $"{mDefaultReciboNetExe}",
+                                                      mDefaultReciboNetExe,
                                                       "&USR &PASS AAB",
                                                       Nothing,
                                                       "http://www.screencast.com/users/demo/folders/ReciboNet/media/cf1e7a01-998e-4f10-a0bf-df9de99afd9e",
@@ -585,7 +583,7 @@ Namespace BusinessLayer
                                                       "Recibos Pendientes de Enviar",
                                                       "",
                                                       "EXE",
-                                                      $"{mDefaultReciboNetExe}",
+                                                      mDefaultReciboNetExe,
                                                       "&USR &PASS AAD",
                                                       EVRERA.BusinessLayer.CLS_Image.ConvertImageToByteArray(My.Resources.Email_Send, System.Drawing.Imaging.ImageFormat.Png),
                                                       "http://www.youtube.com/watch?v=RhkvHn2PlzU",
@@ -597,7 +595,7 @@ Namespace BusinessLayer
                                                       "Recibos Cancelados",
                                                       "",
                                                       "EXE",
-                                                      $"{mDefaultReciboNetExe}",
+                                                      mDefaultReciboNetExe,
                                                       "&USR &PASS AAJ",
                                                       EVRERA.BusinessLayer.CLS_Image.ConvertImageToByteArray(My.Resources.Document_2_Delete, System.Drawing.Imaging.ImageFormat.Png),
                                                       "http://www.youtube.com/watch?v=ncAxcSuQf3s",
@@ -656,7 +654,7 @@ Namespace BusinessLayer
                                                                       "")
 
 
-                Dim oMenuOptionReciboEliminacion As Integer = oMenuBAL.CreateMenuOption(ProcessId,
+                Dim iMenuOptionReciboEliminacion As Integer = oMenuBAL.CreateMenuOption(ProcessId,
                                                                       "Depurar eRecibos",
                                                                       "",
                                                                       "EXE",
@@ -667,7 +665,7 @@ Namespace BusinessLayer
                                                                       m_AssemblyName,
                                                                       "")
 
-                Dim oOptionCHKNet As Integer = oMenuBAL.CreateMenuOption(ProcessId,
+                Dim iOptionCHKNet As Integer = oMenuBAL.CreateMenuOption(ProcessId,
                                       "Verificación de Tablas",
                                       "",
                                       "EXE",
@@ -678,7 +676,7 @@ Namespace BusinessLayer
                                       m_AssemblyName,
                                       "")
 
-                Dim oOption As Integer = oMenuBAL.CreateMenuOption(ProcessId,
+                Dim iDescargarCatalogos As Integer = oMenuBAL.CreateMenuOption(ProcessId,
                                       "Descargar Cátalogos Sat",
                                       "",
                                       "EXE",
@@ -705,7 +703,7 @@ Namespace BusinessLayer
         ''' </summary>
         Private Sub VerifyReciboNETRibbon()
             Dim RibbonBAL As New LORVAVEX.MINETRA.CoreFoundation.Estuder.BusinessLayer.CLS_RibbonConfiguration
-            Dim reciboNET As LORVAVEX.MINETRA.CoreFoundation.Estuder.EntityObjects.CLS_RibbonConfigurationInfo
+            Dim oRibbonInfo As LORVAVEX.MINETRA.CoreFoundation.Estuder.EntityObjects.CLS_RibbonConfigurationInfo
             ' This is read outside the Try, so a failure loading the ribbon table is not wrapped
             ' by the handler below.
             Dim dtMenus As DataTable = RibbonBAL.GetSimpleTable()
@@ -718,8 +716,8 @@ Namespace BusinessLayer
                 ' differ, every run adds another tree.
                 Dim dto As Array = dtMenus.Select("Description = 'ReciboNET'")
                 If dto.Length <= 0 Then
-                    reciboNET = New LORVAVEX.MINETRA.CoreFoundation.Estuder.EntityObjects.CLS_RibbonConfigurationInfo
-                    With reciboNET
+                    oRibbonInfo = New LORVAVEX.MINETRA.CoreFoundation.Estuder.EntityObjects.CLS_RibbonConfigurationInfo
+                    With oRibbonInfo
                         .Descripcion = m_AssemblyName
                         .ParentId = 0
                         .Order = 0
@@ -729,35 +727,34 @@ Namespace BusinessLayer
                     End With
 
                     ' se almacena categoria
-                    Dim CatalogoId As Integer = RibbonBAL.InsertParent(reciboNET)
+                    Dim CategoriaId As Integer = RibbonBAL.InsertParent(oRibbonInfo)
 
-                    reciboNET = New LORVAVEX.MINETRA.CoreFoundation.Estuder.EntityObjects.CLS_RibbonConfigurationInfo
-                    With reciboNET
+                    oRibbonInfo = New LORVAVEX.MINETRA.CoreFoundation.Estuder.EntityObjects.CLS_RibbonConfigurationInfo
+                    With oRibbonInfo
                         .Descripcion = "Importación"
-                        .ParentId = CatalogoId
+                        .ParentId = CategoriaId
                         .Order = 0
                         .ItemType = 1
                     End With
 
                     ' se almacena categoria
-                    Dim IdOCliente As Integer = RibbonBAL.InsertParent(reciboNET)
+                    Dim IdGrupo As Integer = RibbonBAL.InsertParent(oRibbonInfo)
 
                     ' creando los items padre
-                    Dim MenusHijosCliente As New List(Of String)
+                    Dim MenusHijos As New List(Of String)
                     ' Each caption in this list must match a menu option caption exactly as
                     ' stored, or the entry is dropped at the lookup below.
-                    MenusHijosCliente.Add("Importación de recibos")
+                    MenusHijos.Add("Importación de recibos")
 
                     Dim dtOpciones As DataTable = RibbonBAL.GetOptionMenu()
 
-                    For Each menu As String In MenusHijosCliente
-                        reciboNET = New LORVAVEX.MINETRA.CoreFoundation.Estuder.EntityObjects.CLS_RibbonConfigurationInfo
+                    For Each menu As String In MenusHijos
+                        oRibbonInfo = New LORVAVEX.MINETRA.CoreFoundation.Estuder.EntityObjects.CLS_RibbonConfigurationInfo
 
-                        Dim miOpcion As String = menu
                         ' The caption is placed between single quotes in a DataTable filter
                         ' expression, so a caption containing an apostrophe would need it doubled.
                         ' A caption with no matching Opcion row is skipped silently.
-                        Dim vOpcionDbo As Array = dtOpciones.Select(String.Format("Opcion = '{0}'", miOpcion))
+                        Dim vOpcionDbo As Array = dtOpciones.Select(String.Format("Opcion = '{0}'", menu))
 
                         If vOpcionDbo Is Nothing OrElse vOpcionDbo.Length <= 0 Then
                             Continue For
@@ -768,22 +765,22 @@ Namespace BusinessLayer
                         Dim orOpcion As DataRow = vOpcionDbo.GetValue(0)
                         Dim OpcionId As Integer = CType(orOpcion(0), Integer)
                         Dim OpcionDesc As String = CType(orOpcion(1), String)
-                        With reciboNET
+                        With oRibbonInfo
                             .Descripcion = OpcionDesc
                             .ItemType = 2
                             .MenuOptionId = OpcionId
                             .Order = 0
-                            .ParentId = IdOCliente
+                            .ParentId = IdGrupo
                         End With
 
                         ' se almacena categoria
-                        RibbonBAL.InsertChild(reciboNET)
+                        RibbonBAL.InsertChild(oRibbonInfo)
                     Next
 
-                    reciboNET = New LORVAVEX.MINETRA.CoreFoundation.Estuder.EntityObjects.CLS_RibbonConfigurationInfo
-                    With reciboNET
+                    oRibbonInfo = New LORVAVEX.MINETRA.CoreFoundation.Estuder.EntityObjects.CLS_RibbonConfigurationInfo
+                    With oRibbonInfo
                         .Descripcion = "Reportes"
-                        .ParentId = CatalogoId
+                        .ParentId = CategoriaId
                         ' Order 1 places Reportes after Importación, which has Order 0. All
                         ' entries inside a group share Order 0.
                         .Order = 1
@@ -791,23 +788,22 @@ Namespace BusinessLayer
                     End With
 
                     ' se almacena categoria
-                    IdOCliente = RibbonBAL.InsertParent(reciboNET)
+                    IdGrupo = RibbonBAL.InsertParent(oRibbonInfo)
                     ' creando los items padre
-                    MenusHijosCliente = New List(Of String)
+                    MenusHijos = New List(Of String)
 
                     ' The same matching rule applies as for the Importación list: each caption
                     ' must equal an option created in VerifyReciboNetMenu.
-                    MenusHijosCliente.Add("Recibos Pendientes de Enviar")
-                    MenusHijosCliente.Add("Recibos Cancelados")
-                    MenusHijosCliente.Add("Recibos Generados")
-                    MenusHijosCliente.Add("Reporte de Impuesto")
-                    MenusHijosCliente.Add("Reporte de Conceptos / SAT")
+                    MenusHijos.Add("Recibos Pendientes de Enviar")
+                    MenusHijos.Add("Recibos Cancelados")
+                    MenusHijos.Add("Recibos Generados")
+                    MenusHijos.Add("Reporte de Impuesto")
+                    MenusHijos.Add("Reporte de Conceptos / SAT")
 
-                    For Each menu As String In MenusHijosCliente
-                        reciboNET = New LORVAVEX.MINETRA.CoreFoundation.Estuder.EntityObjects.CLS_RibbonConfigurationInfo
+                    For Each menu As String In MenusHijos
+                        oRibbonInfo = New LORVAVEX.MINETRA.CoreFoundation.Estuder.EntityObjects.CLS_RibbonConfigurationInfo
 
-                        Dim miOpcion As String = menu
-                        Dim vOpcionDbo As Array = dtOpciones.Select(String.Format("Opcion = '{0}'", miOpcion))
+                        Dim vOpcionDbo As Array = dtOpciones.Select(String.Format("Opcion = '{0}'", menu))
                         Dim orOpcion As DataRow
                         Dim OpcionId As Integer
                         Dim OpcionDesc As String
@@ -821,20 +817,18 @@ Namespace BusinessLayer
                                 OpcionId = CType(orOpcion(0), Integer)
                                 OpcionDesc = CType(orOpcion(1), String)
 
-                                With reciboNET
+                                With oRibbonInfo
                                     .Descripcion = OpcionDesc
                                     .ItemType = 2
                                     .MenuOptionId = OpcionId
                                     .Order = 0
-                                    .ParentId = IdOCliente
+                                    .ParentId = IdGrupo
 
                                 End With
                                 ' se almacena categoria
-                                RibbonBAL.InsertChild(reciboNET)
+                                RibbonBAL.InsertChild(oRibbonInfo)
 
                             Else
-                                Dim test As Integer
-                                test = 5
                                 Continue For
                             End If
                         End If
@@ -918,15 +912,15 @@ Namespace BusinessLayer
             Dim BackgroundFileName As String = "FondoReciboNet.png"
             ' The image goes to the process's current working directory, not the executable's
             ' folder, so the path depends on where the setup was started.
-            Dim AppdataLocation As String = System.Environment.CurrentDirectory
-            Dim BackgroundImagePath As String = Path.Combine(AppdataLocation, BackgroundFileName)
+            Dim WorkingDirectory As String = System.Environment.CurrentDirectory
+            Dim BackgroundImagePath As String = Path.Combine(WorkingDirectory, BackgroundFileName)
 
             Try
                 ' An existing file is kept even if the embedded image has changed. The path is
                 ' still registered below on every run.
                 If Not File.Exists(BackgroundImagePath) Then
-                    Dim CompanyLogoArray As Byte() = CLS_Image.ConvertImageToByteArray(My.Resources.FondoReciboNet, System.Drawing.Imaging.ImageFormat.Png)
-                    CLS_FileAccess.WriteFile(BackgroundImagePath, CompanyLogoArray)
+                    Dim BackgroundImageArray As Byte() = CLS_Image.ConvertImageToByteArray(My.Resources.FondoReciboNet, System.Drawing.Imaging.ImageFormat.Png)
+                    CLS_FileAccess.WriteFile(BackgroundImagePath, BackgroundImageArray)
                 End If
 
                 Dim oConfig As New LORVAVEX.MINETRA.CoreFoundation.Estuder.BusinessLayer.CLS_ClientConfiguration

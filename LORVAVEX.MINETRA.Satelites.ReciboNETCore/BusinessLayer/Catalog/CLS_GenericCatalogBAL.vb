@@ -5,7 +5,7 @@ Namespace BusinessLayer.Catalog
 
 
         Private dataSetCatalogos As New DataSet
-        Private ClsGenericDAL As New CLS_GenericCatalogDAL
+        Private CatalogDAL As New CLS_GenericCatalogDAL
 
         ''' <summary>
         ''' Each catalog is loaded once per BookName and cached for this instance's lifetime, so a
@@ -18,7 +18,7 @@ Namespace BusinessLayer.Catalog
             Return ExistValueField(BookName, Field, Clave)
         End Function
         Private Sub GetCatalog(ByVal BookName As String, ByVal Field As String)
-            Dim DT As DataTable = ClsGenericDAL.GetValuesCatalogSAT(BookName, Field)
+            Dim DT As DataTable = CatalogDAL.GetValuesCatalogSAT(BookName, Field)
             ' Naming the table after BookName is what lets CatalogExist find it on later calls.
             DT.TableName = BookName
             dataSetCatalogos.Tables.Add(DT)
