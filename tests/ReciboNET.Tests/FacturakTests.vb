@@ -55,7 +55,7 @@ Public Class FacturakTests
         Dim Estado = FK.CLS_ComprobanteBAL.GetCfdiStatus(Info.EmisorRFC, Info.ReceptorRfc, 900, Info.UUID)
         Assert.Equal("Cancelado", Estado.Estado)
 
-        ' As the SAT check of the generated receipts (002 xRNC140010.5 ValidateEstatusOnSAT) records it.
+        ' As the SAT check of the generated receipts (xRNC140010.ValidateEstatusOnSAT) records it.
         Info = BAL.GetComprobante(Info.UUID)
         Info.isCancelledSAT = True : Info.IsCancelled = True : Info.CancelledOn = Date.Now
         Info.EstatusCancelacion = FK.CLS_CancelacionCFDI.GetEnumEstatusCancelacion(Estado.EstatusCancelacion)
