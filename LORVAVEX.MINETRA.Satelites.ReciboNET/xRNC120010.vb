@@ -17,8 +17,7 @@ Public Class xRNC120010
             LoadList()
             LoadPrintOrder()
             FormNameBarStaticItem.Caption = Me.Name
-            Dim NewCls = New CLS_GeneralConfigInfo
-            NewCls = New CLS_GeneralConfigBAL().GetGeneralConfig()
+            Dim oGeneralConfigInfo = New CLS_GeneralConfigBAL().GetGeneralConfig()
             Dim ListNameVersion = [Enum].GetNames(GetType(CLS_GeneralConfigInfo.eVersion))
             If ListNameVersion IsNot Nothing AndAlso ListNameVersion.Length <> 0 Then
                 For Each Version As String In ListNameVersion
@@ -35,24 +34,24 @@ Public Class xRNC120010
 
             ' With no stored config whose Id is positive, IdConfig stays 0 and the controls keep
             ' their defaults.
-            If NewCls IsNot Nothing AndAlso NewCls.Id > 0 Then
+            If oGeneralConfigInfo IsNot Nothing AndAlso oGeneralConfigInfo.Id > 0 Then
                 ' GetName gives Nothing for a stored value the enum does not define, so no name
                 ' matches it.
-                VersionComboBoxEdit.SelectedItem = [Enum].GetName(GetType(CLS_GeneralConfigInfo.eVersion), NewCls.Version)
-                LayoutComboBoxEdit.SelectedItem = [Enum].GetName(GetType(CLS_GeneralConfigInfo.InterfaceType), NewCls.TipoInterfaz)
-                Send2CheckEdit.Checked = NewCls.IsAutomaticSending2Guardata
-                ProjectIdButtonEdit.EditValue = NewCls.IdGuardataProject
-                If NewCls.PrintOrderPrincipal IsNot Nothing Then
+                VersionComboBoxEdit.SelectedItem = [Enum].GetName(GetType(CLS_GeneralConfigInfo.eVersion), oGeneralConfigInfo.Version)
+                LayoutComboBoxEdit.SelectedItem = [Enum].GetName(GetType(CLS_GeneralConfigInfo.InterfaceType), oGeneralConfigInfo.TipoInterfaz)
+                Send2CheckEdit.Checked = oGeneralConfigInfo.IsAutomaticSending2Guardata
+                ProjectIdButtonEdit.EditValue = oGeneralConfigInfo.IdGuardataProject
+                If oGeneralConfigInfo.PrintOrderPrincipal IsNot Nothing Then
                     ' Selecting the principal fires SelectedIndexChanged, which rebuilds the
                     ' secondary list and resets it to index 0. So the secondary must be assigned
                     ' after this line, not before.
-                    ComboBoxEditPrintOrder1.SelectedItem = NewCls.PrintOrderPrincipal
-                    ComboBoxEditPrintOrder2.SelectedItem = NewCls.PrintOrderSecondary
+                    ComboBoxEditPrintOrder1.SelectedItem = oGeneralConfigInfo.PrintOrderPrincipal
+                    ComboBoxEditPrintOrder2.SelectedItem = oGeneralConfigInfo.PrintOrderSecondary
                 Else
                     ComboBoxEditPrintOrder1.SelectedIndex = 0
                 End If
 
-                IdConfig = NewCls.Id
+                IdConfig = oGeneralConfigInfo.Id
             End If
 
         Catch ex As Exception

@@ -442,7 +442,7 @@ Public Class xRNC160010
     ''' message and the original exception as the inner exception.
     ''' </summary>
     Public Sub ExportPDF(ByVal ComprobanteInfo As CLS_ComprobanteInfo, ByVal Directorio As String, ByVal nEmpleado As String, ByVal FhaPago As String)
-        Dim ReportBALQR As New CLS_QRCodeBAL With {.ConnectionString = SystemConnectionString}
+        Dim oQRCodeBAL As New CLS_QRCodeBAL With {.ConnectionString = SystemConnectionString}
         Dim rptInvoice As ReportDocument = Nothing
         Try
             Dim ReportBAL As New CLS_ReportBAL
@@ -469,7 +469,7 @@ Public Class xRNC160010
             Dim InvoiceReportPath As String = ReportBAL.GetRPTFilePath(String.Format("{0}\eFactTMP\", Environment.CurrentDirectory), ReportInfo.Id)
             ' The QR code must be in place before LoadRPT so the report can read it. It is deleted
             ' after the export, also when it fails, and a failed delete is ignored.
-            ReportBALQR.BuildAndInsertQRCode(ComprobanteInfo)
+            oQRCodeBAL.BuildAndInsertQRCode(ComprobanteInfo)
 
             rptInvoice = CLS_Report.LoadRPT(InvoiceReportPath, Parameters, SystemConnectionString)
             Dim Choosen As String = ""
@@ -498,7 +498,7 @@ Public Class xRNC160010
             rptInvoice.Dispose()
             End If
             Try
-                ReportBALQR.DeleteQRCode(ComprobanteInfo)
+                oQRCodeBAL.DeleteQRCode(ComprobanteInfo)
             Catch ex As Exception
 
             End Try

@@ -56,9 +56,9 @@ Partial Public Class xRNC140010
                        MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> DialogResult.Yes Then Exit Sub
         ' The keys are copied on the UI thread so the background thread never reads the grid
         ' selection.
-        Dim lCfdiGeneradorDtoInfo = New List(Of MINETRA.Satelites.ReciboNETCore.EntityLayer.Dto.CLS_RecibosSelectDtoInfo)
+        Dim lRecibosSelectDtoInfo = New List(Of MINETRA.Satelites.ReciboNETCore.EntityLayer.Dto.CLS_RecibosSelectDtoInfo)
         For i = 0 To TempGridCheckMarksSelection.SelectedCount - 1
-            lCfdiGeneradorDtoInfo.Add(New MINETRA.Satelites.ReciboNETCore.EntityLayer.Dto.CLS_RecibosSelectDtoInfo With {
+            lRecibosSelectDtoInfo.Add(New MINETRA.Satelites.ReciboNETCore.EntityLayer.Dto.CLS_RecibosSelectDtoInfo With {
                                .ComprobanteId = CType(TempGridCheckMarksSelection.GetSelectedRow(i), DataRowView)("ComprobanteId"),
                                .ComprobanteBookId = CType(TempGridCheckMarksSelection.GetSelectedRow(i), DataRowView)("ComprobanteBookId"),
                                .UUID = CType(TempGridCheckMarksSelection.GetSelectedRow(i), DataRowView)("UUID")
@@ -69,7 +69,7 @@ Partial Public Class xRNC140010
             .CallBack = CallBack
         }
         ' The send runs on a new thread through CallBack, so this handler returns at once.
-        CallBack.RunMethod(New Threading.Thread(Sub() SendRecibos2GuardataBAL.SendRecibos2Guardata(lCfdiGeneradorDtoInfo)))
+        CallBack.RunMethod(New Threading.Thread(Sub() SendRecibos2GuardataBAL.SendRecibos2Guardata(lRecibosSelectDtoInfo)))
     End Sub
 
     Private Sub GuardataBarButtonItem_ItemClick_(sender As Object, e As ItemClickEventArgs)
@@ -200,7 +200,7 @@ Partial Public Class xRNC140010
                 ValidateEstatusOnSAT()
             End If
         Catch ex As Exception
-            MsgBox(ex.Message.ToString())
+            MsgBox(ex.Message)
             ' The stack trace goes only to the log; the user sees just the message.
             PROCNASA.BusinessLayer.CLS_EventLog.AppendToLogFile("ValidaContraSAT" & ex.Message & " " & ex.StackTrace)
         End Try
@@ -250,11 +250,11 @@ Partial Public Class xRNC140010
                     Dim total As Decimal = rws("total").ToString
                     Dim entity As Facturak.EntityObjects.CLS_CfdiStatusInfo
                     'Implementación SAT - Enero 2013 -- 
-                    entity = Facturak.BusinessLayer.CLS_ComprobanteBAL.GetCfdiStatus(CType(ComprobanteInfo.EmisorRFC, String),
+                    entity = Facturak.BusinessLayer.CLS_ComprobanteBAL.GetCfdiStatus(ComprobanteInfo.EmisorRFC,
                                                                                     ComprobanteInfo.ReceptorRfc,
                                                                                     total,
                                                                                     ComprobanteInfo.UUID)
-                    Dim retVar As String
+                    Dim sEsCancelable As String
 
                     If entity IsNot Nothing Then
                         ' This date and the two status fields below reach storage only in the
@@ -265,12 +265,12 @@ Partial Public Class xRNC140010
                         If entity.Estado = Facturak.CLS_ComprobanteInfo.eEstatusCancelacion.Cancelado.ToString() Then
                             canceladosSAT += 1
                         End If
-                        retVar = entity.EsCancelable
+                        sEsCancelable = entity.EsCancelable
                         ' An empty answer becomes Nulo instead of being handed to the parser.
                         If entity.EsCancelable = "" Then
                             ComprobanteInfo.EsCancelable = Facturak.CLS_ComprobanteInfo.eEsCancelable.Nulo
                         Else
-                            ComprobanteInfo.EsCancelable = Facturak.BusinessLayer.CLS_CancelacionCFDI.GetEnumEsCancelable(retVar)
+                            ComprobanteInfo.EsCancelable = Facturak.BusinessLayer.CLS_CancelacionCFDI.GetEnumEsCancelable(sEsCancelable)
                         End If
 
                         If entity.EstatusCancelacion = "" Then

@@ -326,21 +326,20 @@ Partial Public Class xRNC140010
                         Dim ds As DataSet = BalComprobante.GetReportDataSource(Comp, Serie)
 
 
-                        Dim doctest As XmlDocument
-                        doctest = New XmlDocument()
+                        Dim xmlDoc As New XmlDocument()
                         ' Trim removes leading whitespace, which XmlDocument rejects when it comes
                         ' before the XML declaration. The document is parsed, so malformed CFDXML
                         ' throws instead of being written.
-                        doctest.LoadXml(Comp.CFDXML.Trim())
+                        xmlDoc.LoadXml(Comp.CFDXML.Trim())
 
-                        Dim Name As String = ""
+                        Dim FileName As String = ""
                         ' The name is made of RFC, branch, employee number, series, folio and
                         ' date. Two rows that give the same name write to the same file, and the
                         ' last one wins.
-                        Name = $"{ds.Tables("Emisor").Rows(0)("rfc")}_{sucursal}_{numemp}_{Comp.FolioSeries}_{Comp.FolioNumber}_{fecha}.xml"
+                        FileName = $"{ds.Tables("Emisor").Rows(0)("rfc")}_{sucursal}_{numemp}_{Comp.FolioSeries}_{Comp.FolioNumber}_{fecha}.xml"
                         ' XmlDocument.Save overwrites an existing file of the same name without
                         ' asking.
-                        doctest.Save(path & Name)
+                        xmlDoc.Save(path & FileName)
                     Next
                     MessageBox.Show("Archivo(s) XML guardado(s) correctamente en: " & path, "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 End If
@@ -349,7 +348,7 @@ Partial Public Class xRNC140010
         Catch ex As Exception
             ' The first failure stops the loop. Files already written are kept, and the check
             ' marks are cleared only on this error path.
-            MessageBox.Show(If(ex.Message, ""))
+            MessageBox.Show(ex.Message)
             TempGridCheckMarksSelection.ClearSelection()
         Finally
             ' The wait form is closed only when it was shown, because it is not opened if the user
@@ -411,7 +410,7 @@ Partial Public Class xRNC140010
                 End If
             End If
         Catch ex As Exception
-            MessageBox.Show(If(ex.Message, ""))
+            MessageBox.Show(ex.Message)
             TempGridCheckMarksSelection.ClearSelection()
         Finally
             If SplashScreenManager1.IsSplashFormVisible Then

@@ -44,34 +44,33 @@ Namespace Forms
                     ' the receipt record.
                     qrCodeExportBAL.BuildAndInsertQRCode(ComprobanteInfo)
 
-                    Dim RPT0 As CrystalDecisions.CrystalReports.Engine.ReportDocument = WinForms.eBook.CLS_Report.LoadRPT(ReportPath, Parameters, PROCNASA.GLOBAL.CONFIG.SystemConnectionString)
+                    Dim crReport As CrystalDecisions.CrystalReports.Engine.ReportDocument = WinForms.eBook.CLS_Report.LoadRPT(ReportPath, Parameters, PROCNASA.GLOBAL.CONFIG.SystemConnectionString)
                     Dim FileName As String = ""
                     ' For RFC "ABC", branch "01", employee "123", series "N", folio 45 and payment
                     ' value "P1", this gives "ABC_01_123_N_45_P1.pdf". Every part must be valid in
                     ' a file name.
                     FileName = String.Format("{0}_{1}_{2}_{3}_{4}_{5}.pdf", ComprobanteInfo.EmisorRFC, Sucursal, nEmpleado, ComprobanteInfo.FolioSeries, ComprobanteInfo.FolioNumber, FhaPago)
-                    Dim crFileTypeOption As New CrystalDecisions.Shared.DiskFileDestinationOptions
-                    crFileTypeOption = New CrystalDecisions.Shared.DiskFileDestinationOptions()
+                    Dim crDiskFileOptions As New CrystalDecisions.Shared.DiskFileDestinationOptions
                     ' Directorio is joined without a separator, so it must end with a path
                     ' separator.
-                    crFileTypeOption.DiskFileName = String.Format("{0}{1}", Directorio, FileName)
+                    crDiskFileOptions.DiskFileName = String.Format("{0}{1}", Directorio, FileName)
 
-                    RPT0.ExportOptions.ExportDestinationType = CrystalDecisions.Shared.ExportDestinationType.DiskFile
-                    RPT0.ExportOptions.ExportFormatType = CrystalDecisions.Shared.ExportFormatType.WordForWindows
-                    RPT0.ExportOptions.ExportFormatOptions = New CrystalDecisions.Shared.PdfRtfWordFormatOptions()
+                    crReport.ExportOptions.ExportDestinationType = CrystalDecisions.Shared.ExportDestinationType.DiskFile
+                    crReport.ExportOptions.ExportFormatType = CrystalDecisions.Shared.ExportFormatType.WordForWindows
+                    crReport.ExportOptions.ExportFormatOptions = New CrystalDecisions.Shared.PdfRtfWordFormatOptions()
                     ' The last format assigned before Export is PortableDocFormat, so the file is
                     ' written as PDF using the PdfRtfWordFormatOptions set above.
-                    RPT0.ExportOptions.ExportFormatType = CrystalDecisions.Shared.ExportFormatType.PortableDocFormat
-                    RPT0.ExportOptions.DestinationOptions = crFileTypeOption
+                    crReport.ExportOptions.ExportFormatType = CrystalDecisions.Shared.ExportFormatType.PortableDocFormat
+                    crReport.ExportOptions.DestinationOptions = crDiskFileOptions
 
                     Try
-                    RPT0.Export()
+                    crReport.Export()
                     Finally
-                    crFileTypeOption = Nothing
+                    crDiskFileOptions = Nothing
 
                     ' The report is closed and disposed before the QR is deleted.
-                    RPT0.Close()
-                    RPT0.Dispose()
+                    crReport.Close()
+                    crReport.Dispose()
 
                     '   Se borra el código QR de la carpeta temporal
 
@@ -229,8 +228,8 @@ Namespace Forms
 
         Private Sub ReEnviar()
             Try
-                Dim ErrorPDF As String = ""
-                Dim EnvioOK As Int32 = 0
+                Dim DetalleErrores As String = ""
+                Dim RecibosProcesados As Int32 = 0
                 Dim MailEnviadosOK As Int32 = 0
                 Dim ErrrorEnvio As Int32 = 0
                 Dim _BAL As New Facturak.BusinessLayer.CLS_ComprobanteBAL
@@ -255,8 +254,8 @@ Namespace Forms
 
                     For i = 0 To Me.TempGridCheckMarksSelection.SelectedCount - 1
 
-                        ' EnvioOK counts every receipt attempted, not only the successful ones.
-                        EnvioOK = EnvioOK + 1
+                        ' RecibosProcesados counts every receipt attempted, not only the successful ones.
+                        RecibosProcesados = RecibosProcesados + 1
 
                         'Obtenemos el registro seleccionado
                         Dim ComprobanteId As Integer = TryCast(Me.TempGridCheckMarksSelection.GetSelectedRow(i), System.Data.DataRowView).Item("ComprobanteId")
@@ -274,10 +273,10 @@ Namespace Forms
                         End If
 
                         ComprobanteInfo.Email = correo
-                        Dim m_bal As New CLS_ReciboBAL
+                        Dim oReciboBAL As New CLS_ReciboBAL
                         ' The email is stored in the receipt table before sending, so it persists
                         ' even when the send fails.
-                        m_bal.UpdateEmail(ComprobanteId, ComprobanteBookId, correo)
+                        oReciboBAL.UpdateEmail(ComprobanteId, ComprobanteBookId, correo)
 
                         NomArchCompr = ComprobanteInfo.FolioSeries.ToString() & ComprobanteInfo.FolioNumber.ToString()
 
@@ -287,7 +286,7 @@ Namespace Forms
                             MailEnviadosOK = MailEnviadosOK + 1
                         Else
                             ErrrorEnvio = ErrrorEnvio + 1
-                            ErrorPDF = ErrorPDF & vbCrLf & "El recibo " & NomArchCompr & " no pudo ser enviada: " & Me.ErrorMessage
+                            DetalleErrores = DetalleErrores & vbCrLf & "El recibo " & NomArchCompr & " no pudo ser enviada: " & Me.ErrorMessage
                             ' The message is cleared after each failure so one receipt's error
                             ' text is not repeated under the next.
                             ErrorMessage = ""
@@ -297,13 +296,13 @@ Namespace Forms
                     Next
 
                     XtraProgressControl1.Visible = False
-                    Dim msg As String = "Total de Recibos: " & EnvioOK.ToString()
+                    Dim msg As String = "Total de Recibos: " & RecibosProcesados.ToString()
                     msg = msg & vbCrLf & "Total de Recibos Enviados: " & MailEnviadosOK.ToString()
                     ' The failure section appears only when at least one send failed and produced
                     ' error text.
-                    If Not String.IsNullOrEmpty(ErrorPDF) AndAlso ErrrorEnvio > 0 Then
+                    If Not String.IsNullOrEmpty(DetalleErrores) AndAlso ErrrorEnvio > 0 Then
                         msg = msg & vbCrLf & "Total de Recibos NO Enviados: " & ErrrorEnvio.ToString()
-                        msg = msg & vbCrLf & ErrorPDF
+                        msg = msg & vbCrLf & DetalleErrores
                     End If
                     MessageBox.Show(msg, "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
 
@@ -311,7 +310,7 @@ Namespace Forms
                 End If
             Catch ex As Exception
 
-                MessageBox.Show(String.Format("{0}", ex.Message))
+                MessageBox.Show(ex.Message)
 
             Finally
                 XtraProgressControl1.Visible = False
@@ -334,7 +333,7 @@ Namespace Forms
                 'Pregunta si desea cancelar la(s) Recibo(s) seleccionados
                 If MessageBox.Show(String.Format("Confirma que desea cancelar {0} Recibos de nómina?", Me.TempGridCheckMarksSelection.SelectedCount), "Pregunta", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = DialogResult.Yes Then
                     Dim intTotalComprobantesCanceladosEnSAT As Integer = 0
-                    Dim typeVersionFour As Boolean = False
+                    Dim CanceladoAhora As Boolean = False
 
                     Dim cancellationMotive As String
                     Dim substitutionUUID As String
@@ -390,11 +389,11 @@ Namespace Forms
                         Else
 
                             If CancelaComprobante(ComprobanteInfo, cancellationMotive, substitutionUUID) > 0 Then
-                                ' Only this branch sets typeVersionFour, so the summary below
+                                ' Only this branch sets CanceladoAhora, so the summary below
                                 ' appears only if at least one receipt not yet cancelled was
                                 ' cancelled now. Its count also includes receipts cancelled
                                 ' through the branch above.
-                                typeVersionFour = True
+                                CanceladoAhora = True
                                 intTotalComprobantesCanceladosEnSAT += 1
 
 
@@ -412,9 +411,9 @@ Namespace Forms
                     Dim reciboGeneralConfigBAL = New ReciboNETCore.BusinessLayer.CLS_GeneralConfigBAL
                     Dim reciboGeneralConfigInfo = reciboGeneralConfigBAL.GetGeneralConfig()
 
-                    ' When typeVersionFour is False the user gets no summary, even if some
+                    ' When CanceladoAhora is False the user gets no summary, even if some
                     ' receipts were cancelled in the branch above.
-                    If typeVersionFour Then
+                    If CanceladoAhora Then
                         If generalConfigInfo.CFDVersion = CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.vers3_3 OrElse generalConfigInfo.CFDVersion = CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.vers3_2 OrElse generalConfigInfo.CFDVersion = CoreFoundation.eBOOK.EntityObjects.Facturak.CLS_GeneralConfigInfo.eCFDVersion.vers4_0 Then
                             MessageBox.Show($"{intTotalComprobantesCanceladosEnSAT} Comprobantes CFDI Cancelados correctamente en el sistema y en el SAT", "Presione el boton para continuar", MessageBoxButtons.OK, MessageBoxIcon.Information)
                         Else
@@ -488,7 +487,7 @@ Namespace Forms
                     End If
                     Application.DoEvents()
                 Catch ex As Exception
-                    TryCast(TempGridCheckMarksSelection.GetSelectedRow(i), System.Data.DataRowView).Item("ResultMessage") = String.Format("{0}", ex.Message)
+                    TryCast(TempGridCheckMarksSelection.GetSelectedRow(i), System.Data.DataRowView).Item("ResultMessage") = ex.Message
                 End Try
 
             Next

@@ -41,7 +41,7 @@ Namespace Forms
                         Dialogo.ShowNetwork = True
 
                         If Dialogo.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                            NoCopias = CStr(CInt(Dialogo.PrinterSettings.Copies))
+                            NoCopias = CStr(Dialogo.PrinterSettings.Copies)
                         Else
                             ' Cancelling the dialog stops here, before any receipt is read or QR
                             ' code is created.
@@ -59,8 +59,7 @@ Namespace Forms
 
                         Dim iComprobanteBookId As Integer
 
-                        Dim ChosenGeneralConfig = New CLS_GeneralConfigInfo
-                        ChosenGeneralConfig = New CLS_GeneralConfigBAL().GetGeneralConfig
+                        Dim ChosenGeneralConfig = New CLS_GeneralConfigBAL().GetGeneralConfig
 
                         ' NoCopias holds the dialog's Copies value as text. If it is not a
                         ' positive number, nothing is loaded or printed and the message at the end
@@ -127,7 +126,7 @@ Namespace Forms
                             ' FacturasIds lists every selected id in sorted order in one string,
                             ' for example ids 12 and 7 give "12,7", so one report run prints all
                             ' receipts in that order.
-                            ht.Add("@ComprobanteId", FacturasIds.ToString())
+                            ht.Add("@ComprobanteId", FacturasIds)
                             ' This is the book id of the last row handled by the loop, not one per
                             ' receipt.
                             ht.Add("@ComprobanteBookId", iComprobanteBookId)
@@ -195,8 +194,8 @@ Namespace Forms
 
             ' Negative handles are group or special rows, which have no IsCanceled value to read.
             If e.RowHandle >= 0 Then
-                Dim category As Boolean = CBool(View.GetRowCellValue(e.RowHandle, View.Columns("IsCanceled")))
-                If category Then
+                Dim bCancelado As Boolean = CBool(View.GetRowCellValue(e.RowHandle, View.Columns("IsCanceled")))
+                If bCancelado Then
                     ' Canceled receipts are drawn with a salmon-to-seashell background.
                     e.Appearance.BackColor = Color.Salmon
                     e.Appearance.BackColor2 = Color.SeaShell

@@ -64,7 +64,6 @@ Partial Public Class xRNC140010
     ''' </summary>
     Private IsGuardataActivate As Boolean = False
     Private ConnectionString As String = String.Empty
-    Private this As Object
 #End Region
 
     ''' <summary>
