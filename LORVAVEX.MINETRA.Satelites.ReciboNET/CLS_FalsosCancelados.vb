@@ -146,21 +146,21 @@ Public Class CLS_FalsosCancelados
             Dim reportName As String = "FalsosCanceladosCfdis"
             ' The report is looked up by this fixed name. A missing one, or one with Id 0 or less,
             ' is replaced by a new info.
-            Dim CLS_ReportInfo As CoreFoundation.eBook.EntityObjects.CLS_ReportInfo = reportBl.GetReport(reportName)
-            If CLS_ReportInfo Is Nothing OrElse CLS_ReportInfo.Id <= 0 Then
-                CLS_ReportInfo = New CoreFoundation.eBook.EntityObjects.CLS_ReportInfo
+            Dim oReportInfo As CoreFoundation.eBook.EntityObjects.CLS_ReportInfo = reportBl.GetReport(reportName)
+            If oReportInfo Is Nothing OrElse oReportInfo.Id <= 0 Then
+                oReportInfo = New CoreFoundation.eBook.EntityObjects.CLS_ReportInfo
             End If
-            CLS_ReportInfo.Name = reportName
-            CLS_ReportInfo.Description = "Reporte que muestra los comprobantes que en el sistema estan cancelados y el SAT los tiene vigente."
-            CLS_ReportInfo.ReportType = CoreFoundation.eBook.EntityObjects.CLS_ReportInfo.eReportType.Sql
-            CLS_ReportInfo.SQLStatement = "SELECT * FROM FalsosCancelados"
+            oReportInfo.Name = reportName
+            oReportInfo.Description = "Reporte que muestra los comprobantes que en el sistema estan cancelados y el SAT los tiene vigente."
+            oReportInfo.ReportType = CoreFoundation.eBook.EntityObjects.CLS_ReportInfo.eReportType.Sql
+            oReportInfo.SQLStatement = "SELECT * FROM FalsosCancelados"
             ' Saves only when ActualizarPorChk is set. An existing Id then overrides the value
             ' returned by Save. reportId stays 0 when neither applies.
-            If CLS_ReportInfo.ActualizarPorChk Then
-                reportId = reportBl.Save(CLS_ReportInfo, Nothing)
+            If oReportInfo.ActualizarPorChk Then
+                reportId = reportBl.Save(oReportInfo, Nothing)
             End If
-            If CLS_ReportInfo.Id > 0 Then
-                reportId = CLS_ReportInfo.Id
+            If oReportInfo.Id > 0 Then
+                reportId = oReportInfo.Id
             End If
         Catch ex As Exception
             Throw New Exception(String.Format("GetOrCreateReport: {0}", ex.Message))
@@ -172,11 +172,11 @@ Public Class CLS_FalsosCancelados
             ' The cancelled list ignores year and month; only the generated list is filtered by
             ' them.
             If Not processAllCfdis Then
-                Dim comprobantesDal As New Satelites.ReciboNETCore.BusinessLayer.CLS_ComprobanteRecibo_BAL()
-                dtComprobantes = comprobantesDal.GetComprobantesCancelados()
+                Dim comprobantesBal As New Satelites.ReciboNETCore.BusinessLayer.CLS_ComprobanteRecibo_BAL()
+                dtComprobantes = comprobantesBal.GetComprobantesCancelados()
             Else
-                Dim comprobantesDal As New Satelites.ReciboNETCore.BusinessLayer.CLS_ReciboBAL()
-                dtComprobantes = comprobantesDal.GetRecibosGenerated(month, year)
+                Dim comprobantesBal As New Satelites.ReciboNETCore.BusinessLayer.CLS_ReciboBAL()
+                dtComprobantes = comprobantesBal.GetRecibosGenerated(month, year)
             End If
             ' Resets counter and totalComprobantes to this fetch's row count, or 0 when nothing
             ' came back. This happens on every call, including each month of VerifyByYear.
@@ -190,27 +190,26 @@ Public Class CLS_FalsosCancelados
         End Try
     End Sub
     Private Function ValidateEstatusOnSAT(m_ComprobanteInfo As DataRow) As Facturak.EntityObjects.CLS_CfdiStatusInfo
-        Dim CLS_CfdiStatusInfo As Facturak.EntityObjects.CLS_CfdiStatusInfo = Nothing
+        Dim oCfdiStatusInfo As Facturak.EntityObjects.CLS_CfdiStatusInfo = Nothing
         Try
             Dim cfdiXml As String = CType(m_ComprobanteInfo("CFDXML"), String)
-            Dim xmlReader As New System.Xml.XmlDocument()
+            Dim xmlDoc As New System.Xml.XmlDocument()
             Dim XmlDs As New DataSet
-            xmlReader.LoadXml(cfdiXml)
-            Dim nodeReader As New System.Xml.XmlNodeReader(xmlReader)
+            xmlDoc.LoadXml(cfdiXml)
+            Dim nodeReader As New System.Xml.XmlNodeReader(xmlDoc)
             XmlDs.ReadXml(nodeReader)
-            Dim dtTimbrado As New DataTable
             ' ReadXml turns the root element's attributes into columns of Tables(0), so "total" is
             ' the receipt total.
             Dim totalComprobante As Decimal = CDec(XmlDs.Tables(0).Rows(0).Item("total").ToString)
             Dim m_EmisorRFC As String = CType(m_ComprobanteInfo("EmisorRFC"), String)
             Dim m_ReceptorRFC As String = CType(m_ComprobanteInfo("ReceptorRFC"), String)
             Dim m_Uuid As String = CType(m_ComprobanteInfo("UUID"), String)
-            CLS_CfdiStatusInfo = CLS_ComprobanteBAL.GetCfdiStatus(m_EmisorRFC, m_ReceptorRFC, CDbl(totalComprobante), m_Uuid)
+            oCfdiStatusInfo = CLS_ComprobanteBAL.GetCfdiStatus(m_EmisorRFC, m_ReceptorRFC, CDbl(totalComprobante), m_Uuid)
         Catch ex As Exception
             ' Wrapped and rethrown, so one unreadable XML stops the whole run.
             Throw New Exception(String.Format("ValidateEstatusOnSAT: {0}", ex.Message))
         End Try
-        Return CLS_CfdiStatusInfo
+        Return oCfdiStatusInfo
     End Function
     ''' <summary>
     ''' Doubles single quotes so values can sit inside T-SQL literals, e.g. d'a becomes d''a.
@@ -394,16 +393,16 @@ Public Class CLS_FalsosCancelados
             splash.SetWaitFormCaption("Verificación de tablas")
             splash.SetWaitFormDescription("Verificando book de comprobantes principal")
             Dim monthInString As String
-            Dim bookName As String = String.Format("{0}", CLS_ComprobanteDAO.BookName)
+            Dim bookName As String = CLS_ComprobanteDAO.BookName
             Dim comprobanteDao As New CLS_ComprobanteDAO
             Dim total As Integer = comprobanteDao.CheckFields(bookName)
             splash.SetWaitFormDescription("Verificando book de comprobantes recibidos")
-            bookName = String.Format("{0}", "eFact_ReceivedCFD")
+            bookName = "eFact_ReceivedCFD"
             total = comprobanteDao.CheckFields(bookName)
             yearsConfigured = GetYearsConfigured()
             For Each year As String In yearsConfigured
-                For counter As Integer = 1 To 12
-                    monthInString = IIf(counter < 10, "0" & counter.ToString, counter.ToString)
+                For iMonth As Integer = 1 To 12
+                    monthInString = IIf(iMonth < 10, "0" & iMonth.ToString, iMonth.ToString)
                     bookName = String.Format("{0}{1}{2}", CLS_ComprobanteDAO.BookName, year, monthInString)
                     splash.SetWaitFormDescription(String.Format("Verificando book: {0}", bookName))
                     total = comprobanteDao.CheckFields(bookName)

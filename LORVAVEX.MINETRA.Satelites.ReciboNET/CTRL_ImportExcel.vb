@@ -23,16 +23,16 @@ Public Class CTRL_ImportExcel
     Public Function GetExcelFile(ByRef BookDataSet As CLS_BookDataset, Version As String) As String
         Try
 
-            Using dialog_1 As New OpenFileDialog()
-            dialog_1.InitialDirectory = "c:\"
-            dialog_1.Filter = "Excel Files (*.xls)|*.xls|Excel Files  (*.xlsx)|*.xlsx"
-            dialog_1.FilterIndex = 1
-            dialog_1.RestoreDirectory = True
-            If dialog_1.ShowDialog() = DialogResult.OK Then
+            Using fileDialog As New OpenFileDialog()
+            fileDialog.InitialDirectory = "c:\"
+            fileDialog.Filter = "Excel Files (*.xls)|*.xls|Excel Files  (*.xlsx)|*.xlsx"
+            fileDialog.FilterIndex = 1
+            fileDialog.RestoreDirectory = True
+            If fileDialog.ShowDialog() = DialogResult.OK Then
                 ' Cleared first so the HasError check below reflects only this import and not an
                 ' earlier one.
                 Me.GridControl1.DataSource = Nothing
-                If Not String.IsNullOrWhiteSpace(dialog_1.FileName) Then
+                If Not String.IsNullOrWhiteSpace(fileDialog.FileName) Then
 
                     SplashScreenManager1.ShowWaitForm()
                     SplashScreenManager1.SetWaitFormCaption("Importando archivo")
@@ -43,15 +43,15 @@ Public Class CTRL_ImportExcel
                     Select Case Version
                         Case "Excel_1_0"
                             Dim ObjInterface As New LORVAVEX.MINETRA.Satelites.ReciboNETCore.Interfaces.CLS_InterfaceExcel
-                            ObjInterface.ImportDocument(dialog_1.FileName, BookDataSet)
+                            ObjInterface.ImportDocument(fileDialog.FileName, BookDataSet)
 
                         Case "Excel_1_1"
                             Dim ObjInterface As New LORVAVEX.MINETRA.Satelites.ReciboNETCore.Interfaces.CLS_InterfaceExcel_1
-                            ObjInterface.ImportDocument(dialog_1.FileName, BookDataSet)
+                            ObjInterface.ImportDocument(fileDialog.FileName, BookDataSet)
 
                         Case "Excel_1_2"
                             Dim ObjInterface As New LORVAVEX.MINETRA.Satelites.ReciboNETCore.Interfaces.CLS_InterfaceExcel_12
-                            ObjInterface.ImportDocument(dialog_1.FileName, BookDataSet)
+                            ObjInterface.ImportDocument(fileDialog.FileName, BookDataSet)
                     End Select
 
                     ' CopyToDataTable throws on an empty set, hence the length check. Null
@@ -81,7 +81,7 @@ Public Class CTRL_ImportExcel
                     End If
                     BitacoraBAL.Save(Bitacora)
 
-                    Return dialog_1.FileName
+                    Return fileDialog.FileName
                 End If
             End If
             End Using
@@ -105,7 +105,7 @@ Public Class CTRL_ImportExcel
                 For Each Reng As DataRow In BookDataSet.HeaderTable.Rows
                     Reng("ConceptoPago") = TipoNomina
                     ' "Q01" with "Pago Extra" gives "Q01-PagoExtra".
-                    Reng("ClaveNomina") = String.Format("{0}-{1}", Reng("ClaveNomina"), TipoNomina.Replace(" ", "").ToString)
+                    Reng("ClaveNomina") = String.Format("{0}-{1}", Reng("ClaveNomina"), TipoNomina.Replace(" ", ""))
                 Next
 
                 InterfaceExcel.SaveDocument(BookDataSet)

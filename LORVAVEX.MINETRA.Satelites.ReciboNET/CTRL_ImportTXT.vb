@@ -39,17 +39,17 @@ Public Class CTRL_ImportTXT
                 ' problems through ErroMessage rather than by throwing.
                 Select Case Version
                     Case "Texto_1_0"
-                        Dim Cls As New CLS_InterfaceTxt
-                        Cls.ImportDocument(FilePath, BookDataSet)
-                        ErroMessage = Cls.ErroMessage
+                        Dim oInterfaceTxt As New CLS_InterfaceTxt
+                        oInterfaceTxt.ImportDocument(FilePath, BookDataSet)
+                        ErroMessage = oInterfaceTxt.ErroMessage
                     Case "Texto_1_1"
-                        Dim Cls As New CLS_InterfaceTxt_1
-                        Cls.ImportDocument(FilePath, BookDataSet)
-                        ErroMessage = Cls.ErroMessage
+                        Dim oInterfaceTxt As New CLS_InterfaceTxt_1
+                        oInterfaceTxt.ImportDocument(FilePath, BookDataSet)
+                        ErroMessage = oInterfaceTxt.ErroMessage
                     Case "Texto_1_2"
-                        Dim Cls As New CLS_InterfaceTxt_12
-                        Cls.ImportDocument(FilePath, BookDataSet)
-                        ErroMessage = Cls.ErroMessage
+                        Dim oInterfaceTxt As New CLS_InterfaceTxt_12
+                        oInterfaceTxt.ImportDocument(FilePath, BookDataSet)
+                        ErroMessage = oInterfaceTxt.ErroMessage
                 End Select
                 ' The selected path is returned whether or not errors were found. An empty return
                 ' does not mean the file was valid.
@@ -138,7 +138,7 @@ Public Class CTRL_ImportTXT
                     ' The payroll type is added to the key with its spaces removed, e.g. "A12"
                     ' with "Quincenal Ordinaria" becomes "A12-QuincenalOrdinaria". Calling Save
                     ' again on the same rows adds the suffix a second time.
-                    Row("ClaveNomina") = String.Format("{0}-{1}", Row.Item("ClaveNomina"), TipoNomina.Replace(" ", "").ToString)
+                    Row("ClaveNomina") = String.Format("{0}-{1}", Row.Item("ClaveNomina"), TipoNomina.Replace(" ", ""))
                 Next
                 ' Saving always goes through CLS_InterfaceTxt, even when the file was imported
                 ' with the 1.0.1 or 1.2 importer.

@@ -24,14 +24,14 @@ Public Class CTRL_ImportXml
     Public Function GetXmlFiles(ByRef BookDataSet As CLS_BookDataset, Version As String) As String
         Try
 
-            Using dialog_1 As New OpenFileDialog()
-            dialog_1.InitialDirectory = "c:\"
-            dialog_1.Filter = "Excel Files (*.xml)|*.xml"
-            dialog_1.FilterIndex = 2
-            dialog_1.Multiselect = True
-            If dialog_1.ShowDialog() = DialogResult.OK Then
+            Using fileDialog As New OpenFileDialog()
+            fileDialog.InitialDirectory = "c:\"
+            fileDialog.Filter = "Excel Files (*.xml)|*.xml"
+            fileDialog.FilterIndex = 2
+            fileDialog.Multiselect = True
+            If fileDialog.ShowDialog() = DialogResult.OK Then
                 Me.GridControl1.DataSource = Nothing
-                If Not String.IsNullOrWhiteSpace(dialog_1.FileName) Then
+                If Not String.IsNullOrWhiteSpace(fileDialog.FileName) Then
 
                     SplashScreenManager1.ShowWaitForm()
                     SplashScreenManager1.SetWaitFormCaption("Importando archivo")
@@ -42,7 +42,7 @@ Public Class CTRL_ImportXml
                     Select Case Version
                         Case "Xml_3_2", "Xml_4_0"
                             Dim ObjInterface As New LORVAVEX.MINETRA.Satelites.ReciboNETCore.Interfaces.CLS_InterfaceXml
-                            ObjInterface.ImportDocument(dialog_1.FileNames, BookDataSet)
+                            ObjInterface.ImportDocument(fileDialog.FileNames, BookDataSet)
                     End Select
 
                     ' CopyToDataTable throws on an empty set, so the grid is bound only when at
@@ -74,7 +74,7 @@ Public Class CTRL_ImportXml
 
                     ' For three files this reads "3 archivos (xml) seleccionados. (yyyyMMdd)" with
                     ' the current date.
-                    Return String.Format("{0} archivos (xml) seleccionados. ({1})", dialog_1.FileNames.Length, DateTime.Now.ToString("yyyyMMdd"))
+                    Return String.Format("{0} archivos (xml) seleccionados. ({1})", fileDialog.FileNames.Length, DateTime.Now.ToString("yyyyMMdd"))
                 End If
             End If
             End Using
@@ -98,7 +98,7 @@ Public Class CTRL_ImportXml
                 For Each Reng As DataRow In BookDataSet.HeaderTable.Rows
                     Reng("ConceptoPago") = TipoNomina
                     ' "Q01" with "Pago Extra" becomes "Q01-PagoExtra".
-                    Reng("ClaveNomina") = String.Format("{0}-{1}", Reng("ClaveNomina"), TipoNomina.Replace(" ", "").ToString)
+                    Reng("ClaveNomina") = String.Format("{0}-{1}", Reng("ClaveNomina"), TipoNomina.Replace(" ", ""))
                 Next
 
                 InterfaceExcel.SaveDocument(BookDataSet)

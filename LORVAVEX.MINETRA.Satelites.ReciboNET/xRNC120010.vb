@@ -62,18 +62,18 @@ Public Class xRNC120010
     Private Sub SaveBarButtonItem_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles SaveBarButtonItem.ItemClick
         Try
             If FormIsValid() Then
-                Dim newcls = New CLS_GeneralConfigInfo
-                newcls.Id = IdConfig
+                Dim oGeneralConfigInfo = New CLS_GeneralConfigInfo
+                oGeneralConfigInfo.Id = IdConfig
                 ' FormIsValid has required a selected item, so Text is one of the enum names added
                 ' in Load and Parse finds it.
-                newcls.Version = CType(CInt([Enum].Parse(GetType(CLS_GeneralConfigInfo.eVersion), VersionComboBoxEdit.Text)), CLS_GeneralConfigInfo.eVersion)
-                newcls.TipoInterfaz = CType(CInt([Enum].Parse(GetType(CLS_GeneralConfigInfo.InterfaceType), LayoutComboBoxEdit.Text)), CLS_GeneralConfigInfo.InterfaceType)
+                oGeneralConfigInfo.Version = CType(CInt([Enum].Parse(GetType(CLS_GeneralConfigInfo.eVersion), VersionComboBoxEdit.Text)), CLS_GeneralConfigInfo.eVersion)
+                oGeneralConfigInfo.TipoInterfaz = CType(CInt([Enum].Parse(GetType(CLS_GeneralConfigInfo.InterfaceType), LayoutComboBoxEdit.Text)), CLS_GeneralConfigInfo.InterfaceType)
                 ' FormIsValid turns an empty project id into 0, so CInt gets a number here.
-                newcls.IdGuardataProject = CInt(ProjectIdButtonEdit.EditValue)
-                newcls.IsAutomaticSending2Guardata = Send2CheckEdit.Checked
-                newcls.PrintOrderPrincipal = CStr(ComboBoxEditPrintOrder1.EditValue)
-                newcls.PrintOrderSecondary = CStr(ComboBoxEditPrintOrder2.EditValue)
-                Call New CLS_GeneralConfigBAL().Save(newcls)
+                oGeneralConfigInfo.IdGuardataProject = CInt(ProjectIdButtonEdit.EditValue)
+                oGeneralConfigInfo.IsAutomaticSending2Guardata = Send2CheckEdit.Checked
+                oGeneralConfigInfo.PrintOrderPrincipal = CStr(ComboBoxEditPrintOrder1.EditValue)
+                oGeneralConfigInfo.PrintOrderSecondary = CStr(ComboBoxEditPrintOrder2.EditValue)
+                Call New CLS_GeneralConfigBAL().Save(oGeneralConfigInfo)
                 MessageBox.Show("Configuracion actualizada", "Informacion", MessageBoxButtons.OK, MessageBoxIcon.Information)
                 Me.Close()
             End If

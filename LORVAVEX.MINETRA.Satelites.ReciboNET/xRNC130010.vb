@@ -19,7 +19,7 @@ Public Class xRNC130010
     Private InterfaceExcel As CTRL_ImportExcel
     Private InterfaceTxt As CTRL_ImportTXT
     Private IsSaved As Boolean = False
-    Private Setting As Boolean = False
+    Private MissingConfiguration As Boolean = False
     Private m_Bookdataset As CLS_BookDataset
 
     Public Property Bookdataset() As CLS_BookDataset
@@ -46,10 +46,10 @@ Public Class xRNC130010
                     FormNameBarStaticItem.Caption = Me.Name
                     Call LoadCombosInformation()
                 Catch ex As Exception
-                    ' Setting is true only when no general configuration exists. That case shows
+                    ' MissingConfiguration is true only when no general configuration exists. That case shows
                     ' an error icon and then closes the form, because nothing can be imported
                     ' without a layout.
-                    If Setting Then
+                    If MissingConfiguration Then
                         MessageBox.Show(ex.Message, "Información", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Else
                         MessageBox.Show(ex.Message, "Informacion", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -57,7 +57,7 @@ Public Class xRNC130010
                 Finally
                     bEnableEvents = True
                     bStart = True
-                    If Setting Then
+                    If MissingConfiguration Then
                         Me.Close()
                     End If
                 End Try
@@ -65,7 +65,7 @@ Public Class xRNC130010
         End If
     End Sub
 
-    Private Sub ButtonEdit1_ButtonClick(sender As Object, e As DevExpress.XtraEditors.Controls.ButtonPressedEventArgs) Handles FileNameButtonEdit.ButtonClick
+    Private Sub FileNameButtonEdit_ButtonClick(sender As Object, e As DevExpress.XtraEditors.Controls.ButtonPressedEventArgs) Handles FileNameButtonEdit.ButtonClick
         Try
             ' The layout is routed by substring, so every enum name containing "Excel" or "Texto"
             ' (for example Excel_1_2) goes to that import control.
@@ -293,7 +293,7 @@ Public Class xRNC130010
 
         If configurationInfo Is Nothing Then
             ' Tells the Load handler to show an error and close the form.
-            Setting = True
+            MissingConfiguration = True
             Throw New Exception("Favor de agregar la configuración")
         End If
 

@@ -60,7 +60,7 @@ Public Class xRNC130110
 #End Region
 
 #Region "Eventos de obtencion de archivos"
-    Private Sub ButtonEdit1_ButtonClick(sender As Object, e As DevExpress.XtraEditors.Controls.ButtonPressedEventArgs) Handles FileNameButtonEdit.ButtonClick
+    Private Sub FileNameButtonEdit_ButtonClick(sender As Object, e As DevExpress.XtraEditors.Controls.ButtonPressedEventArgs) Handles FileNameButtonEdit.ButtonClick
         Try
             ' Matching by substring lets every version of a format share one handler, so
             ' "Excel_1_0" and "Excel_1_1" both open the Excel picker.
@@ -83,7 +83,7 @@ Public Class xRNC130110
 #Region "Eventos de guardado de informacion"
     Private Sub SaveBarButtonItem_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles SaveBarButtonItem.ItemClick
         Try
-            Dim businesConfig As New ReciboNETCore.BusinessLayer.CLS_BitacoraBAL
+            Dim oBitacoraBAL As New ReciboNETCore.BusinessLayer.CLS_BitacoraBAL
             Dim entityitem As New ReciboNETCore.EntityLayer.CLS_BitacoraInfo
             ' ConfigurationIsValid either returns True or throws with a message for the user,
             ' which the Catch below shows.
@@ -117,9 +117,9 @@ Public Class xRNC130110
                                 Me.InterfaceXml.Save(m_Bookdataset, Me.TipoNominaLookUpEdit.Text)
                         End Select
 
-                        entityitem = businesConfig.GetentityObject(CInt(Bookdataset.HeaderTable.Rows(0).Item("IdBitacora")))
+                        entityitem = oBitacoraBAL.GetentityObject(CInt(Bookdataset.HeaderTable.Rows(0).Item("IdBitacora")))
                         entityitem.Descripcion = Me.DescriptionTextEdit.Text.Trim
-                        businesConfig.Save(entityitem)
+                        oBitacoraBAL.Save(entityitem)
                         ' Set before Close so FormClosing does not ask to save again.
                         IsSaved = True
                         SplashScreenManager1.CloseWaitForm()

@@ -39,7 +39,7 @@ Public Class xRNC160010
     ''' the check-mark selection are attached. The two CLS_Invoices helpers are created last, so the
     ''' acuse buttons rely on Load having finished.
     ''' </summary>
-    Private Sub xFEC600010_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub xRNC160010_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Call LoadUserPermissions()
         Call InitData()
         Call ConfigureMotiveLookUpEdit()
@@ -289,7 +289,7 @@ Public Class xRNC160010
                 ' The XML is only parsed when it has content. With an empty CFDXML the DataSet has
                 ' no tables, so the certificate and seal stay empty but the function still returns
                 ' True.
-                CType(ComprobanteDataSet, DataSet).ReadXml(stringReader)
+                ComprobanteDataSet.ReadXml(stringReader)
             End If
         End If
 

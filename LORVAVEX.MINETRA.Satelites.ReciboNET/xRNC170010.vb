@@ -110,7 +110,7 @@ Public Class xRNC170010
                 dt = dv.ToTable(True, "CLAVE_TRABAJADOR", "TOTAL")
                 Trabajadoresdt = dt
                 LoadEspiritGridSource()
-                CType(ButtonEdit1, DevExpress.XtraEditors.TextEdit).Text = opf.FileName
+                ButtonEdit1.Text = opf.FileName
                 allowRowStyle = True
             End If
         End If
@@ -150,8 +150,8 @@ Public Class xRNC170010
     Private Sub LoadEspiritGridSource()
         If Trabajadoresdt IsNot Nothing AndAlso Trabajadoresdt.Rows.Count > 0 Then
             Dim counter As Integer = 0
-            Dim LforNum As New List(Of CLS_EspiritSource)
-            GridControl1.DataSource = LforNum
+            Dim EmptySource As New List(Of CLS_EspiritSource)
+            GridControl1.DataSource = EmptySource
             For Each row As DataRow In Trabajadoresdt.Rows
                 ' Rows whose key is empty or not numeric are skipped. For the rest TOTAL must
                 ' convert to Double or CDbl throws.

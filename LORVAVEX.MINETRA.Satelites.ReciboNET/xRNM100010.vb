@@ -224,7 +224,7 @@ Public Class xRNM100010
 
             Catch ex As Exception
 
-                MessageBox.Show(String.Format("{0}", ex.Message))
+                MessageBox.Show(ex.Message)
 
             Finally
 

@@ -41,17 +41,17 @@ Public Class CLS_Invoices
             MOD_General.gSystemConfig.ApplicationDirectory = String.Format("{0}\", System.Environment.CurrentDirectory)
             MOD_General.gSystemConfig.TempDirectory = MOD_General.gSystemConfig.ApplicationDirectory & "eFactTMP\"
 
-            Dim v1 = String.Format("{0}\v{1}.xml", MOD_General.gSystemConfig.TempDirectory, ParentForm.Name.ToLower)
-            If System.IO.File.Exists(v1) Then
-                gv.RestoreLayoutFromXml(v1)
+            Dim LayoutFile = String.Format("{0}\v{1}.xml", MOD_General.gSystemConfig.TempDirectory, ParentForm.Name.ToLower)
+            If System.IO.File.Exists(LayoutFile) Then
+                gv.RestoreLayoutFromXml(LayoutFile)
                 Return True
             Else
                 'Save layout
                 System.IO.Directory.CreateDirectory(MOD_General.gSystemConfig.TempDirectory)
                 ' The v1 prefix keeps the baseline apart from the user layout, so
                 ' ClearDevexpressLayout can go back to it.
-                v1 = String.Format("{0}\v1{1}.xml", MOD_General.gSystemConfig.TempDirectory, ParentForm.Name.ToLower)
-                gv.SaveLayoutToXml(v1)
+                LayoutFile = String.Format("{0}\v1{1}.xml", MOD_General.gSystemConfig.TempDirectory, ParentForm.Name.ToLower)
+                gv.SaveLayoutToXml(LayoutFile)
                 Return False
             End If
         Catch ex As Exception
@@ -71,8 +71,8 @@ Public Class CLS_Invoices
                 System.IO.Directory.CreateDirectory(MOD_General.gSystemConfig.TempDirectory)
             End If
 
-            Dim v1 = String.Format("{0}\v{1}.xml", MOD_General.gSystemConfig.TempDirectory, ParentForm.Name.ToLower)
-            gv.SaveLayoutToXml(v1)
+            Dim LayoutFile = String.Format("{0}\v{1}.xml", MOD_General.gSystemConfig.TempDirectory, ParentForm.Name.ToLower)
+            gv.SaveLayoutToXml(LayoutFile)
 
             Return True
         Catch ex As Exception
@@ -85,12 +85,12 @@ Public Class CLS_Invoices
     ''' </summary>
     Public Function ClearDevexpressLayout(ParentForm As Form, gv As DevExpress.XtraGrid.Views.Grid.GridView) As Boolean
         Try
-            Dim v1 = String.Format("{0}\v{1}.xml", MOD_General.gSystemConfig.TempDirectory, ParentForm.Name.ToLower)
-            If System.IO.File.Exists(v1) Then
-                System.IO.File.Delete(v1)
+            Dim LayoutFile = String.Format("{0}\v{1}.xml", MOD_General.gSystemConfig.TempDirectory, ParentForm.Name.ToLower)
+            If System.IO.File.Exists(LayoutFile) Then
+                System.IO.File.Delete(LayoutFile)
 
-                v1 = String.Format("{0}\v1{1}.xml", MOD_General.gSystemConfig.TempDirectory, ParentForm.Name.ToLower)
-                gv.RestoreLayoutFromXml(v1)
+                LayoutFile = String.Format("{0}\v1{1}.xml", MOD_General.gSystemConfig.TempDirectory, ParentForm.Name.ToLower)
+                gv.RestoreLayoutFromXml(LayoutFile)
                 Return True
             Else
                 Return False

@@ -51,7 +51,7 @@ Namespace Classes
                         ExecuteReciboNetCHK()
                         Exit Select
                     Case "AAA"
-                        ExecuteTestForm()
+                        ExecuteImportacionRecibos()
                         Exit Select
                     Case "AAB"
                         ExecuteGeneralConfig()
@@ -151,12 +151,12 @@ Namespace Classes
                         If Not Me.ParameterList Is Nothing AndAlso Me.ParameterList.Count > 2 Then
                             IdUsuario = Me.ParameterList(2)
                         End If
-                        Dim cfgd As New CLS_FalsosCancelados()
-                        cfgd.processAllCfdis = Create
+                        Dim oFalsosCancelados As New CLS_FalsosCancelados()
+                        oFalsosCancelados.processAllCfdis = Create
                         ' After this case, End terminates the whole process as soon as RunProcess
                         ' returns. Nothing after PerformOption runs, and no Finally blocks up the
                         ' stack run either.
-                        cfgd.RunProcess(TipoFacturacion, IdUsuario)
+                        oFalsosCancelados.RunProcess(TipoFacturacion, IdUsuario)
                         End
                     Case Else
                         MessageBox.Show("ReciboNet.EXE Opción seleccionada no existe.", "", Windows.Forms.MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -172,14 +172,14 @@ Namespace Classes
             PerformForm(New xRNC210010())
         End Sub
         Public Sub PerformMenuCompaniaClick(ByVal e As Microsoft.VisualBasic.ApplicationServices.StartupEventArgs)
-            Dim oDirectoryEntityInfo As CoreFoundation.eBook.EntityObjects.DefaultBooks.CLS_CompaniaInfo
+            Dim oCompaniaInfo As CoreFoundation.eBook.EntityObjects.DefaultBooks.CLS_CompaniaInfo
             Dim BookId As Integer
             Dim DocumentNumber As Integer = 0
             Try
-                oDirectoryEntityInfo = New CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_CompaniaBAL().GetCompaniaInfo()
+                oCompaniaInfo = New CoreFoundation.eBook.BusinessLayer.DefaultBooks.CLS_CompaniaBAL().GetCompaniaInfo()
                 BookId = New CoreFoundation.eBOOK.BusinessLayer.CLS_Book().GetId("eFact_CompanyInfo")
-                If (Not oDirectoryEntityInfo Is Nothing AndAlso oDirectoryEntityInfo.Id > 0) Then
-                    DocumentNumber = oDirectoryEntityInfo.Id
+                If (Not oCompaniaInfo Is Nothing AndAlso oCompaniaInfo.Id > 0) Then
+                    DocumentNumber = oCompaniaInfo.Id
                 End If
                 ' A BookId of 0 or less means the company book was not found, so no form is
                 ' opened.
@@ -231,8 +231,8 @@ Namespace Classes
 
                 Dim BookId As Integer
                 BookId = New CoreFoundation.eBOOK.BusinessLayer.CLS_Book().GetId("eFact_Sucursales")
-                Using frmCompanyInfo As xEBC110014 = New xEBC110014
-                    With frmCompanyInfo
+                Using frmSucursales As xEBC110014 = New xEBC110014
+                    With frmSucursales
                         .BookId = BookId
                         If e IsNot Nothing Then
                             Dim urlDocumentation = CLS_ExecutableArguments.ArgumentRequest(e.CommandLine, "URLDOC")
@@ -288,26 +288,26 @@ Namespace Classes
             gGeneralConfig = New Facturak.BusinessLayer.CLS_GeneralConfigBAL().LoadGeneralConfiguracion()
             ' Declared without a type, so the UrlDocumentation, MdiParent and Show calls are bound
             ' at run time and work for either form class.
-            Dim oxFEC240012
+            Dim oFoliosForm
             If gGeneralConfig.CFDVersion = CLS_GeneralConfigInfo.eCFDVersion.v4_0 Or gGeneralConfig.CFDVersion = CLS_GeneralConfigInfo.eCFDVersion.v4_0_1 Then
-                oxFEC240012 = New xFEC260010
+                oFoliosForm = New xFEC260010
             Else
 
-                oxFEC240012 = New xFEC240011
+                oFoliosForm = New xFEC240011
 
             End If
 
             If e IsNot Nothing Then
                 Dim urlDocumentation = CLS_ExecutableArguments.ArgumentRequest(e.CommandLine, "URLDOC")
                 If Not String.IsNullOrEmpty(urlDocumentation) Then
-                    oxFEC240012.UrlDocumentation = urlDocumentation
+                    oFoliosForm.UrlDocumentation = urlDocumentation
                 End If
             End If
             If Parent IsNot Nothing Then
-                oxFEC240012.MdiParent = Parent
-                oxFEC240012.Show()
+                oFoliosForm.MdiParent = Parent
+                oFoliosForm.Show()
             Else
-                oxFEC240012.ShowDialog()
+                oFoliosForm.ShowDialog()
             End If
         End Sub
         Public Sub PerformMenuFormatoImpresionClick(ByVal Parent As System.Windows.Forms.Form)
@@ -328,26 +328,26 @@ Namespace Classes
             ' Same rule as folios: CFD 4.0 and 4.0.1 use xFEC240012, any other version uses
             ' xFEC240011.
             gGeneralConfig = New Facturak.BusinessLayer.CLS_GeneralConfigBAL().LoadGeneralConfiguracion()
-            Dim oxFEC240011
+            Dim oSeriesForm
             If gGeneralConfig.CFDVersion = CLS_GeneralConfigInfo.eCFDVersion.v4_0 Or gGeneralConfig.CFDVersion = CLS_GeneralConfigInfo.eCFDVersion.v4_0_1 Then
-                oxFEC240011 = New xFEC240012
+                oSeriesForm = New xFEC240012
             Else
 
-                oxFEC240011 = New xFEC240011
+                oSeriesForm = New xFEC240011
 
             End If
 
             If e IsNot Nothing Then
                 Dim urlDocumentation = CLS_ExecutableArguments.ArgumentRequest(e.CommandLine, "URLDOC")
                 If Not String.IsNullOrEmpty(urlDocumentation) Then
-                    oxFEC240011.UrlDocumentation = urlDocumentation
+                    oSeriesForm.UrlDocumentation = urlDocumentation
                 End If
             End If
             If Parent IsNot Nothing Then
-                oxFEC240011.MdiParent = Parent
-                oxFEC240011.Show()
+                oSeriesForm.MdiParent = Parent
+                oSeriesForm.Show()
             Else
-                oxFEC240011.ShowDialog()
+                oSeriesForm.ShowDialog()
             End If
 
         End Sub
@@ -463,7 +463,7 @@ Namespace Classes
         Private Sub ExecuteGeneralConfig()
             PerformForm(New xRNC120010())
         End Sub
-        Private Sub ExecuteTestForm()
+        Private Sub ExecuteImportacionRecibos()
             PerformForm(New xRNC100010())
         End Sub
         Private Function ExecuteReciboNetCHK() As Boolean

@@ -50,7 +50,7 @@ Partial Public Class xRNC140010
         Try
             Select Case e.Response.StepCustom
                 Case "ERROR"
-                    MessageBox.Show($"{e.Response.MssgError}", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
+                    MessageBox.Show(e.Response.MssgError, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
                     Splash.Hide()
                 Case "MESSAGE"
                     Splash.Show(e.Response.MssgGral, e.Response.MssgDet)

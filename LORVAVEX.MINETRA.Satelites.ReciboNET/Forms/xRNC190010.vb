@@ -137,13 +137,13 @@ Public Class xRNC190010
 
     Private Sub BarButtonItemSincronizar_ItemClick(sender As Object, e As DevExpress.XtraBars.ItemClickEventArgs) Handles BarButtonItemSincronizar.ItemClick
         Try
-            Dim Year As Integer
+            Dim Mes As Integer
             Dim Sqlwhere As String
 
             With Me
-                ' Year holds the month number from SelectMonth; the year itself is read from
+                ' Mes holds the month number from SelectMonth; the year itself is read from
                 ' ComboBoxEditYear.Text before the thread starts.
-                Year = SelectMonth()
+                Mes = SelectMonth()
 
                 Sqlwhere = String.Empty
                 For ctr As Integer = 0 To TempGridCheckBoxRowSelector.SelectedCount - 1
@@ -157,7 +157,7 @@ Public Class xRNC190010
                 If Not String.IsNullOrEmpty(Sqlwhere) Then
                     ' Se añadio el SelectMonth() 
                     Dim Anio As Integer = CInt(.ComboBoxEditYear.Text)
-                    CallBack.RunMethod(New System.Threading.Thread(Sub() RecibosBAL.UpdateComprobante(CallBack, Anio, Year, Sqlwhere)))
+                    CallBack.RunMethod(New System.Threading.Thread(Sub() RecibosBAL.UpdateComprobante(CallBack, Anio, Mes, Sqlwhere)))
                 End If
             End With
 
@@ -238,7 +238,7 @@ Public Class xRNC190010
                     Service.AuthSoapHdValue.UserName = EVRERA.BusinessLayer.CLS_Encryption.Encrypt("usuario.ejemplo")
                     Service.AuthSoapHdValue.Password = EVRERA.BusinessLayer.CLS_Encryption.Encrypt("<PASSWORD>")
 
-                    Dim P_ProjectInfoService As CoreFoundation.MinetraLicenseService.CLS_ProjectInfo = Service.GetProject(Convert.ToInt32(ProjectId))
+                    Dim P_ProjectInfoService As CoreFoundation.MinetraLicenseService.CLS_ProjectInfo = Service.GetProject(ProjectId)
 
                     If P_ProjectInfoService Is Nothing Then
                         Throw New Exception(String.Format("No fue posible encontrar al proyecto [{0}] especificado en el Projects.sys", ProjectId))
@@ -327,7 +327,7 @@ Public Class xRNC190010
             Select Case e.Response.StepCustom
                 Case "ERROR"
                     'Si hubiese algun error syncronizando mostramos el mensaje al usuario
-                    MessageBox.Show($"{e.Response.MssgError}")
+                    MessageBox.Show(e.Response.MssgError)
 
                     'Ocultamos el splash screen
                     Splash.Hide()

@@ -10,8 +10,8 @@ Public Class xRNC200010
 		Try
 			Me.ComboBoxEditPeriodos.Properties.Items.Clear()
 
-			Dim _compensacionBal As New ReciboNETCore.BusinessLayer.CLS_ReciboBAL()
-			For Each drFila As DataRow In _compensacionBal.GetAnio.Rows
+			Dim _reciboBAL As New ReciboNETCore.BusinessLayer.CLS_ReciboBAL()
+			For Each drFila As DataRow In _reciboBAL.GetAnio.Rows
 				Me.ComboBoxEditPeriodos.Properties.Items.Add(drFila("Anio"))
 			Next
 			Me.ComboBoxEditPeriodos.SelectedIndex = 0
@@ -48,7 +48,7 @@ Public Class xRNC200010
 			Select Case e.Response.StepCustom
 
 				Case "ERROR"
-					MessageBox.Show(String.Format("{0}", e.Response.MssgError))
+					MessageBox.Show(e.Response.MssgError)
 					Me.Splash.Hide()
 				Case "MESSAGER"
 					Me.Splash.Show(e.Response.MssgGral, e.Response.MssgDet)
@@ -75,9 +75,9 @@ Public Class xRNC200010
 		' The year is read here on the UI thread, before the worker starts. The combo text must be
 		' a whole number, or this throws and no query runs.
 		Dim iANIO As Integer = Convert.ToInt32(Me.ComboBoxEditPeriodos.Text)
-		Dim _CLS_ReciboBAL As New ReciboNETCore.BusinessLayer.CLS_ReciboBAL
+		Dim _reciboBAL As New ReciboNETCore.BusinessLayer.CLS_ReciboBAL
 		' The query runs on a new thread and reports back only through GralCallBack.
-		CallBack.RunMethod(New Threading.Thread(Sub() _CLS_ReciboBAL.GetRePortImpuestos(Me.CallBack, iANIO)))
+		CallBack.RunMethod(New Threading.Thread(Sub() _reciboBAL.GetRePortImpuestos(Me.CallBack, iANIO)))
 	End Sub
     Private Sub BarButtonItemeXPORT_ItemClick(sender As Object, e As ItemClickEventArgs) Handles BarButtonItemeXPORT.ItemClick
 		CLS_Excel.ExportAndOpenExcelFile(Me.GridControl1)

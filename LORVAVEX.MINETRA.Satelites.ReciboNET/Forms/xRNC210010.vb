@@ -37,7 +37,7 @@ Public Class xRNC210010
 #Region "Events"
 
 
-    Private Sub xRNC200010_Load(sender As Object, e As EventArgs) Handles MyBase.Load
+    Private Sub xRNC210010_Load(sender As Object, e As EventArgs) Handles MyBase.Load
         Try
 
             FormNameBarStaticItem.Caption = Me.Name
@@ -68,7 +68,7 @@ Public Class xRNC210010
         Try
             Select Case e.Response.StepCustom
                 Case "ERROR"
-                    MessageBox.Show(String.Format("{0}", e.Response.MssgError))
+                    MessageBox.Show(e.Response.MssgError)
                     Splash.Hide()
                 Case "MESSAGER"
                     Splash.Show(e.Response.MssgGral, e.Response.MssgDet)

@@ -19,8 +19,7 @@ Public Class xRNC220010
     Private Marcar As Boolean = True
     Private Sub LoadTrabajadores()
         Try
-            Dim xmlMeses As String = String.Empty
-            Dim xmlTrabajadores As String = String.Empty
+            Dim ListaMeses As String = String.Empty
 
             'Lo primero es obtener los meses seleccionados
             Dim _MesesItemChecked As DevExpress.XtraEditors.BaseCheckedListBoxControl.CheckedItemCollection = CheckedListBoxControlMeses.CheckedItems
@@ -35,8 +34,8 @@ Public Class xRNC220010
             For Each _MyItem As DevExpress.XtraEditors.Controls.CheckedListBoxItem In _MesesItemChecked
                 ' The months become a comma-separated list in checked order, not XML. For example,
                 ' ticking Enero and Marzo gives "1,3".
-                xmlMeses += IIf(xmlMeses.Length > 0, ",", "")
-                xmlMeses += _MyItem.Value
+                ListaMeses += IIf(ListaMeses.Length > 0, ",", "")
+                ListaMeses += _MyItem.Value
             Next
 
             'Limpiamos el listado actual
@@ -44,7 +43,7 @@ Public Class xRNC220010
 
             ' The list is cleared before the query, so if the query fails the worker list stays
             ' empty. The year is passed as the combo's text.
-            Dim _TableTrabajadores As DataTable = ComprobanteBLL.GetNumTrabajador(ComboBoxEditYear.Text, xmlMeses)
+            Dim _TableTrabajadores As DataTable = ComprobanteBLL.GetNumTrabajador(ComboBoxEditYear.Text, ListaMeses)
 
             ' Each row becomes one item, with no merging of repeated employee numbers.
             For Each _row As DataRow In _TableTrabajadores.Rows
@@ -84,7 +83,7 @@ Public Class xRNC220010
             Select Case e.Response.StepCustom
 
                 Case "ERROR"
-                    MessageBox.Show(String.Format("{0}", e.Response.MssgError))
+                    MessageBox.Show(e.Response.MssgError)
                     Splash.Hide()
                     ' Only the PDF button is re-enabled here. The XML handler re-enables its own
                     ' button once GetRecibosLotesXML returns.
@@ -142,8 +141,7 @@ Public Class xRNC220010
             'Deshabilitamos el boton
             BarButtonItemPDF.Enabled = False
 
-            Dim xmlMeses As String = String.Empty
-            Dim xmlTrabajadores As String = String.Empty
+            Dim ListaMeses As String = String.Empty
 
             'Lo primero es obtener los meses seleccionados
             Dim _MesesItemChecked As DevExpress.XtraEditors.BaseCheckedListBoxControl.CheckedItemCollection = CheckedListBoxControlMeses.CheckedItems
@@ -159,21 +157,21 @@ Public Class xRNC220010
 
             'Cargamos los meses en xml
             For Each _MyItem As DevExpress.XtraEditors.Controls.CheckedListBoxItem In _MesesItemChecked
-                xmlMeses += IIf(xmlMeses.Length > 0, ",", "")
-                xmlMeses += _MyItem.Value
+                ListaMeses += IIf(ListaMeses.Length > 0, ",", "")
+                ListaMeses += _MyItem.Value
             Next
 
             'Obtenemos los trabajadores
             Dim _TrabajadoresItemChecked As DevExpress.XtraEditors.BaseCheckedListBoxControl.CheckedItemCollection = CheckedListBoxControlTrabjadores.CheckedItems
 
             ' If no worker is checked, an empty string is passed on as the worker list.
-            Dim xmlTrabajador As String = String.Empty
+            Dim ListaTrabajadores As String = String.Empty
 
             'Cargamos los trabajadores
             For Each _MyItem As DevExpress.XtraEditors.Controls.CheckedListBoxItem In _TrabajadoresItemChecked
                 ' Builds the same comma-separated format as the months, for example "1001,1002".
-                xmlTrabajador += IIf(xmlTrabajador.Length > 0, ",", "")
-                xmlTrabajador += _MyItem.Value
+                ListaTrabajadores += IIf(ListaTrabajadores.Length > 0, ",", "")
+                ListaTrabajadores += _MyItem.Value
             Next
 
             'Obtenemos la ruta para salvar el archivo
@@ -191,7 +189,7 @@ Public Class xRNC220010
 
             ' Progress, errors and completion arrive through CallBack_GralCallBack, which
             ' re-enables the PDF button.
-            ComprobanteBLL.GetRecibosLotes(CallBack, _Ruta, ComboBoxEditYear.Text, xmlMeses, xmlTrabajador)
+            ComprobanteBLL.GetRecibosLotes(CallBack, _Ruta, ComboBoxEditYear.Text, ListaMeses, ListaTrabajadores)
 
         Catch ex As Exception
             MessageBox.Show(ex.Message, "Información", MessageBoxButtons.OK, MessageBoxIcon.Information)
@@ -234,8 +232,7 @@ Public Class xRNC220010
             'Deshabilitamos el boton
             BarButtonItemExportarXML.Enabled = False
 
-            Dim xmlMeses As String = String.Empty
-            Dim xmlTrabajadores As String = String.Empty
+            Dim ListaMeses As String = String.Empty
 
             'Lo primero es obtener los meses seleccionados
             Dim _MesesItemChecked As DevExpress.XtraEditors.BaseCheckedListBoxControl.CheckedItemCollection = CheckedListBoxControlMeses.CheckedItems
@@ -249,20 +246,20 @@ Public Class xRNC220010
 
             'Cargamos los meses en xml
             For Each _MyItem As DevExpress.XtraEditors.Controls.CheckedListBoxItem In _MesesItemChecked
-                xmlMeses += IIf(xmlMeses.Length > 0, ",", "")
-                xmlMeses += _MyItem.Value
+                ListaMeses += IIf(ListaMeses.Length > 0, ",", "")
+                ListaMeses += _MyItem.Value
             Next
 
             'Obtenemos los trabajadores
             Dim _TrabajadoresItemChecked As DevExpress.XtraEditors.BaseCheckedListBoxControl.CheckedItemCollection = CheckedListBoxControlTrabjadores.CheckedItems
 
-            Dim xmlTrabajador As String = String.Empty
+            Dim ListaTrabajadores As String = String.Empty
 
             'Cargamos los trabajadores
             For Each _MyItem As DevExpress.XtraEditors.Controls.CheckedListBoxItem In _TrabajadoresItemChecked
                 ' Same comma-separated worker list as the PDF export.
-                xmlTrabajador += IIf(xmlTrabajador.Length > 0, ",", "")
-                xmlTrabajador += _MyItem.Value
+                ListaTrabajadores += IIf(ListaTrabajadores.Length > 0, ",", "")
+                ListaTrabajadores += _MyItem.Value
             Next
 
             'Obtenemos la ruta para salvar el archivo
@@ -276,7 +273,7 @@ Public Class xRNC220010
                 Return
             End If
 
-            ComprobanteBLL.GetRecibosLotesXML(CallBack, _Ruta, ComboBoxEditYear.Text, xmlMeses, xmlTrabajador)
+            ComprobanteBLL.GetRecibosLotesXML(CallBack, _Ruta, ComboBoxEditYear.Text, ListaMeses, ListaTrabajadores)
             ' Runs as soon as GetRecibosLotesXML returns, not on the FINISHED step.
             BarButtonItemExportarXML.Enabled = True
 
