@@ -9,7 +9,6 @@ Namespace Classes
 ''' </summary>
 Public Class CLS_Interface2Guardata
     Inherits Facturak.Business.CLS_IoXMLBAL.CLS_Interface2GuardataCore
-    Private ExistBookDataSet As CLS_BookDataset
     Public Property ComplementosPagosImportados As String
 
     Sub New()

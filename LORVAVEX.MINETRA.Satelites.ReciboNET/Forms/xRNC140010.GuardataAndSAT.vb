@@ -48,7 +48,7 @@ Partial Public Class xRNC140010
         End Try
     End Sub
 
-    Private Sub GuardataBarButtonItem_ItemClick(sender As Object, e As ItemClickEventArgs) Handles Send2GuardataBarButtonItem.ItemClick
+    Private Sub Send2GuardataBarButtonItem_ItemClick(sender As Object, e As ItemClickEventArgs) Handles Send2GuardataBarButtonItem.ItemClick
         If IsGuardataActivate Then Exit Sub
         ' Nothing is sent without a selection and a configured project.
         If TempGridCheckMarksSelection Is Nothing OrElse TempGridCheckMarksSelection.SelectedCount <= 0 OrElse IdGuardataProject <= 0 Then Exit Sub
