@@ -560,15 +560,15 @@ Namespace BusinessLayer
                                                                      "",
                                                                      m_AssemblyName)
 
-                Dim DiaryID As Integer
-                DiaryID = oMenuBAL.CreateMenuItem(OperationId,
+                Dim DiariaId As Integer
+                DiariaId = oMenuBAL.CreateMenuItem(OperationId,
                                                   "Diaria",
                                                   "",
                                                   m_AssemblyName)
 
                 ' Entries under Diaria carry an icon converted to PNG bytes. Options elsewhere
                 ' pass Nothing.
-                Dim IdImportacion As Integer = oMenuBAL.CreateMenuOption(DiaryID,
+                Dim IdImportacion As Integer = oMenuBAL.CreateMenuOption(DiariaId,
                                                       "Importación de recibos",
                                                       "",
                                                       "EXE",
@@ -579,7 +579,7 @@ Namespace BusinessLayer
                                                       m_AssemblyName,
                                                       "")
 
-                Dim IdRecibosPendientes As Integer = oMenuBAL.CreateMenuOption(DiaryID,
+                Dim IdRecibosPendientes As Integer = oMenuBAL.CreateMenuOption(DiariaId,
                                                       "Recibos Pendientes de Enviar",
                                                       "",
                                                       "EXE",
@@ -591,7 +591,7 @@ Namespace BusinessLayer
                                                       "")
 
 
-                Dim iMenuRecibosCancelados As Integer = oMenuBAL.CreateMenuOption(DiaryID,
+                Dim iMenuRecibosCancelados As Integer = oMenuBAL.CreateMenuOption(DiariaId,
                                                       "Recibos Cancelados",
                                                       "",
                                                       "EXE",
@@ -602,7 +602,7 @@ Namespace BusinessLayer
                                                       m_AssemblyName,
                                                       "")
 
-                Dim iRecibosGenerados As Integer = oMenuBAL.CreateMenuOption(DiaryID,
+                Dim iRecibosGenerados As Integer = oMenuBAL.CreateMenuOption(DiariaId,
                                                       "Recibos Generados",
                                                       "",
                                                       "EXE",
@@ -613,7 +613,7 @@ Namespace BusinessLayer
                                                       m_AssemblyName,
                                                       "")
 
-                Dim iReporteImpuesto As Integer = oMenuBAL.CreateMenuOption(DiaryID,
+                Dim iReporteImpuesto As Integer = oMenuBAL.CreateMenuOption(DiariaId,
                                                       "Reporte de Impuesto",
                                                       "",
                                                       "EXE",
@@ -624,7 +624,7 @@ Namespace BusinessLayer
                                                       m_AssemblyName,
                                                       "")
 
-                Dim iReporteConceptosSat As Integer = oMenuBAL.CreateMenuOption(DiaryID,
+                Dim iReporteConceptosSat As Integer = oMenuBAL.CreateMenuOption(DiariaId,
                                                       "Reporte de Conceptos / SAT",
                                                       "",
                                                       "EXE",
